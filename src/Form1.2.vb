@@ -26,8 +26,6 @@ Partial Public Class Form1
     Dim animaGifBuf32(1000)() As Int32
     Dim animaGifBufOk(1000) As Boolean
 
-    Dim quantizer As WuQuantizer
-
     Dim optimizeTransparent As Boolean
 
     Dim midiStream As Integer

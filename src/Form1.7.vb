@@ -14,8 +14,6 @@ Partial Public Class Form1
 #End Region 'Var
 
 #Region "Win32API"
-    Private Declare Function GetPixel Lib "gdi32" (ByVal hdc As IntPtr, _
-                            ByVal nXPos As Integer, ByVal nYPos As Integer) As Integer
 #End Region 'Win32API
 
 #Region "フォーム処理"

@@ -141,16 +141,6 @@ Partial Public Class Form1
     ''' </summary>
     Private compBmpW, compBmpH As Integer
 
-    ''' <summary>
-    ''' Each frame has its own inner array, so frames can differ in length and be filled one at a
-    ''' time.
-    ''' </summary>
-    Private animaGifBuf()() As Byte            'コピー対象のアニメGIFデータ
-    ''' <summary>
-    ''' Integer is 4 bytes, so at one entry per pixel a 320×240 frame takes 76,800 entries, about
-    ''' 300 KB.
-    ''' </summary>
-    Private animaGifBuf32()() As Integer        '32ビットRGBデータ
     Private setGifImagesize As Size        'アニメGIFの作成するサイズ
     Private setGifQuality As animatedGif.GifQuality '減色モード
     ''' <summary>
