@@ -109,6 +109,8 @@ Partial Public Class Form1
         ' Frame numbers run 1 to imageCountMax, matching the slot indices.
         TrackBarTrim.Maximum = imageCountMax
         TrackBarTrim.SetRange(1, imageCountMax)
+        ' Mono's SetRange does not pull Value into the new range, as .NET does.
+        TrackBarTrim.Value = Math.Min(Math.Max(TrackBarTrim.Value, 1), imageCountMax)
         TrackBarTrim.TickFrequency = 1
         LabelTrimCountMax.Text = imageCountMax.ToString
         'TrackBarTrimLeft

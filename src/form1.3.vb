@@ -149,6 +149,8 @@ Partial Public Class Form1
             TrackBarTrim.Minimum = 1
             TrackBarTrim.Maximum = imageCountMax
             TrackBarTrim.SetRange(1, imageCountMax)
+            ' Mono's SetRange does not pull Value into the new range, as .NET does.
+            TrackBarTrim.Value = Math.Min(Math.Max(TrackBarTrim.Value, 1), imageCountMax)
             TrackBarTrim.TickFrequency = 1
             LabelTrimCountMax.Text = imageCountMax.ToString        'サンプル
             TrackBarTrimLeft.Width = bmpOrg(1).Width + 2 + 14 + 14
@@ -234,6 +236,8 @@ Partial Public Class Form1
         TrackBarEdit.Minimum = 1
         TrackBarEdit.Maximum = imageCountMax
         TrackBarEdit.SetRange(1, imageCountMax)
+        ' Mono's SetRange does not pull Value into the new range, as .NET does.
+        TrackBarEdit.Value = Math.Min(Math.Max(TrackBarEdit.Value, 1), imageCountMax)
         TrackBarEdit.TickFrequency = 1
         LabelEditCountMax.Text = imageCountMax.ToString        'サンプル
 
@@ -685,7 +689,13 @@ Partial Public Class Form1
         For LoopCounter As Integer = 0 To MaxFrameCount - 1
             Dim curOffset As Integer = LoopCounter * 4
             ' Each frame delay is a 4-byte integer in hundredths of a second, so frame n starts at
-            ' byte n*4.
+            ' byte n*4. Where the item holds only the selected frame's delay (libgdiplus), that
+            ' frame is selected and its item read.
+            If curOffset + 4 > PItemDelay.Value.Length Then
+                animatedImage.SelectActiveFrame(Dimension, LoopCounter)
+                PItemDelay = animatedImage.GetPropertyItem(FrameDelay)
+                curOffset = 0
+            End If
             FrameDelays(LoopCounter) = BitConverter.ToInt32(PItemDelay.Value, curOffset)
         Next LoopCounter
         'PItemLoopCnt.Value を Short 型変数に取得する。
