@@ -667,7 +667,12 @@ Partial Public Class Form1
     End Function
 
     Private Sub ButtonAmebaImageFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonAmebaImageFolder.Click
-        System.Diagnostics.Process.Start("http://blog.ameba.jp/ucs/upload/srvimagelist.do")
+        Try
+            System.Diagnostics.Process.Start("http://blog.ameba.jp/ucs/upload/srvimagelist.do")
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono 6.8 finds xdg-open for a URL but does not start it, so it is started here.
+            System.Diagnostics.Process.Start("xdg-open", "http://blog.ameba.jp/ucs/upload/srvimagelist.do")
+        End Try
     End Sub
 
     Private Sub showInformationAmeba(ByVal str As String)
