@@ -69,8 +69,11 @@ Public Module Ui
                               Optional ByVal fileName As String = Nothing, Optional ByVal color As Color = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Dim timer As New Timer() With {.Interval = 50}
+        Dim busy As Boolean = False
         AddHandler timer.Tick,
             Sub()
+                If busy Then Return
+                busy = True
                 For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                     If Not f.Visible Then Continue For
                     If f.GetType().Name = "MessageBoxForm" Then
@@ -89,6 +92,7 @@ Public Module Ui
                         End If
                     End If
                 Next
+                busy = False
             End Sub
         timer.Start()
         Try

@@ -7,4 +7,4 @@ cd "$(dirname "$0")/.."
 dotnet build stubs/ameba/ameba.vbproj -nologo -v q
 dotnet build tests/tests.vbproj -nologo -v q
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
-mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/tests.dll -noshadow
+timeout 1200 mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/bin/Debug/net48/tests.dll -noshadow
