@@ -43,3 +43,20 @@ Public Class SettingsTests
         Assert.InRange(form.Height, open - 2, open - 1)
     End Sub
 End Class
+
+Public Class SavedSettingsTests
+    <Fact>
+    Public Sub SavingKeepsTheValuesThatWereNotChanged()
+        Dim settings As strider.My.MySettings = strider.My.MySettings.Default
+        Dim names As String() = {"textinitwindowwidth", "textinitjpgquality", "checkftppasv", "radioinitgifquality"}
+        Dim before As Object() = names.Select(Function(n) settings(n)).ToArray()
+        settings.textinitfps = "12"
+        settings.Save()
+
+        Dim again As New strider.My.MySettings()
+        Assert.Equal("12", again.textinitfps)
+        Assert.Equal(before, names.Select(Function(n) again(n)).ToArray())
+        settings.textinitfps = "10"
+        settings.Save()
+    End Sub
+End Class
