@@ -56,7 +56,6 @@ Public Class SavedSettingsTests
         Dim again As New strider.My.MySettings()
         Assert.Equal("12", again.textinitfps)
         Assert.Equal(before, names.Select(Function(n) again(n)).ToArray())
-        settings.textinitfps = "10"
-        settings.Save()
+        settings.Reset()
     End Sub
 End Class
