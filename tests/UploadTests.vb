@@ -106,13 +106,17 @@ Public Class UploadTests
         Assert.Equal("http://blog.ameba.jp/ucs/upload/srvimagelist.do", File.ReadAllText(opened).Trim())
     End Sub
 
+    Private Shared Sub FtpLogin(ByVal form As strider.Form1)
+        form.TextFtpHost.Text = "127.0.0.1:" & Servers.FtpPort
+        form.TextFtpUser.Text = "user"
+        form.TextFtpPassword.Text = "pass"
+    End Sub
+
     <Fact>
     Public Sub FtpUploadsStillJpegPassiveIntoTheFixedDirectory()
         Dim form As strider.Form1 = NewForm1()
         CaptureStills(form, Picture(40, 30, Color.White, Color.Red, New Rectangle(0, 0, 10, 10)))
-        form.TextFtpHost.Text = "127.0.0.1:" & Servers.FtpPort
-        form.TextFtpUser.Text = "user"
-        form.TextFtpPassword.Text = "pass"
+        FtpLogin(form)
         form.TextFtpDirectory.Text = "up"
         form.TextFtpFilename.Text = "/shot.jpg/"
         form.CheckFtpPasv.Checked = True
@@ -129,9 +133,7 @@ Public Class UploadTests
     <Fact>
     Public Sub FtpUploadsMadeGifActiveUnderTheDefaultName()
         Dim form As strider.Form1 = MadeClip()
-        form.TextFtpHost.Text = "127.0.0.1:" & Servers.FtpPort
-        form.TextFtpUser.Text = "user"
-        form.TextFtpPassword.Text = "pass"
+        FtpLogin(form)
         form.TextFtpDirectory.Text = ""
         form.TextFtpFilename.Text = ""
         form.CheckFtpPasv.Checked = False
