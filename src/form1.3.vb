@@ -737,6 +737,7 @@ Partial Public Class Form1
         TimerAnima.Interval = FrameDelays(FrameCount - 1) * 10
         '再描画
         Me.Invalidate(True)
+        Me.PictureEdit.Invalidate()
     End Sub
 
     'タイマーコントロールの設定

@@ -29,6 +29,9 @@ Public Class GifTests
         Dim form As strider.Form1 = NewForm1()
         CaptureStills(form, Frames)
         form.TextEditFPS.Text = "5"
+        form.TabControl1.SelectedTab = form.TabPageEdit
+        Dim paintedFrames As New List(Of Integer)
+        AddHandler form.PictureEdit.Paint, Sub() paintedFrames.Add(CInt(Field(form, "FrameCount")))
 
         Click(form, "ButtonEditMake_Click")
 
@@ -37,6 +40,10 @@ Public Class GifTests
         Assert.Equal("ファイルサイズ: " & Format(New FileInfo(fileName).Length, "#,##0") & " バイト", form.Label_filesize.Text)
         Assert.True(form.TimerAnima.Enabled)
         Assert.Equal(200, form.TimerAnima.Interval)
+        ' The edit tab's picture is painted again with each later frame as the clip plays.
+        Pump(700)
+        Assert.Contains(2, paintedFrames)
+        Assert.Contains(3, paintedFrames)
     End Sub
 
     <Fact>
