@@ -65,6 +65,23 @@ Public Class EncoderTests
     End Sub
 
     <Fact>
+    Public Sub TransparentColourKeepsItsEntryAmongMoreThan256Colours()
+        ' The transparent colour is used once, less than any other, so it would be merged first were
+        ' it not kept. With 500 colours the tables are packed while it is kept.
+        For Each count As Integer In {300, 500}
+            Dim frame As New Bitmap(32, 32)
+            For i As Integer = 0 To 32 * 32 - 1
+                Dim n As Integer = Math.Min(i \ 2, count - 2)
+                frame.SetPixel(i Mod 32, i \ 32, Color.FromArgb((n Mod 25) * 10, (n \ 25) * 10, 100))
+            Next
+            frame.SetPixel(31, 31, Color.FromArgb(10, 20, 255))
+            Using gif As Bitmap = Decode(Encode(0, Color.FromArgb(10, 20, 255), frame))
+                Assert.Equal(0, gif.GetPixel(31, 31).A)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub FrameThatFillsTheCodeTableIsDecodedWhole()
         ' Noise of 256 colours over 300 x 300 pixels needs far more than 4096 codes, so the table fills and starts again.
         Dim random As New Random(7)

@@ -36,31 +36,31 @@ Friend Class GifWriter
         Dim w As Integer = image.Width
         Dim h As Integer = image.Height
 
-        ' ピクセルを R,G,B の 3 バイトずつに並べる
+        ' ピクセルを B,G,R の 3 バイトずつに並べる（OptimumColor の並び）
         Dim argb(w * h * 4 - 1) As Byte
         Using bmp As New Bitmap(image)
             Dim locked As BitmapData = bmp.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
             Runtime.InteropServices.Marshal.Copy(locked.Scan0, argb, 0, argb.Length)
             bmp.UnlockBits(locked)
         End Using
-        Dim rgb(w * h * 3 - 1) As Byte
+        Dim bgr(w * h * 3 - 1) As Byte
         For i As Integer = 0 To w * h - 1
-            rgb(i * 3) = argb(i * 4 + 2)
-            rgb(i * 3 + 1) = argb(i * 4 + 1)
-            rgb(i * 3 + 2) = argb(i * 4)
+            bgr(i * 3) = argb(i * 4)
+            bgr(i * 3 + 1) = argb(i * 4 + 1)
+            bgr(i * 3 + 2) = argb(i * 4 + 2)
         Next
 
         ' 減色してパレット番号に置き換える
-        Dim oc As New OptimumColor(rgb, rgb.Length, sample, transparent)
+        Dim oc As New OptimumColor(bgr, bgr.Length, sample, transparent)
         Dim palette() As Byte = oc.Process()
         Dim colors As Integer = palette.Length \ 3
         Dim indices(w * h - 1) As Byte
         Dim mapped As New Dictionary(Of Integer, Byte)
         For i As Integer = 0 To w * h - 1
-            Dim key As Integer = (CInt(rgb(i * 3)) << 16) Or (CInt(rgb(i * 3 + 1)) << 8) Or rgb(i * 3 + 2)
+            Dim key As Integer = (CInt(bgr(i * 3)) << 16) Or (CInt(bgr(i * 3 + 1)) << 8) Or bgr(i * 3 + 2)
             Dim index As Byte
             If Not mapped.TryGetValue(key, index) Then
-                index = CByte(oc.Map(rgb(i * 3), rgb(i * 3 + 1), rgb(i * 3 + 2)))
+                index = CByte(oc.Map(bgr(i * 3), bgr(i * 3 + 1), bgr(i * 3 + 2)))
                 mapped(key) = index
             End If
             indices(i) = index
@@ -70,7 +70,7 @@ Friend Class GifWriter
         Dim transparentIndex As Integer = -1
         If Not transparent.IsEmpty Then
             For i As Integer = 0 To colors - 1
-                If palette(i * 3) = transparent.R AndAlso palette(i * 3 + 1) = transparent.G AndAlso palette(i * 3 + 2) = transparent.B Then
+                If palette(i * 3) = transparent.B AndAlso palette(i * 3 + 1) = transparent.G AndAlso palette(i * 3 + 2) = transparent.R Then
                     transparentIndex = i
                     Exit For
                 End If
@@ -96,7 +96,10 @@ Friend Class GifWriter
         WriteShort(s, w)
         WriteShort(s, h)
         s.WriteByte(CByte(&H80 Or (bits - 1)))
-        s.Write(palette, 0, palette.Length)
+        ' パレットは B,G,R の順なので、R,G,B に並べ替えて書く
+        For i As Integer = 0 To colors - 1
+            s.Write(New Byte() {palette(i * 3 + 2), palette(i * 3 + 1), palette(i * 3)}, 0, 3)
+        Next
         s.Write(New Byte((1 << bits) * 3 - palette.Length - 1) {}, 0, (1 << bits) * 3 - palette.Length)
 
         WriteLzw(s, indices, Math.Max(2, bits))

@@ -93,9 +93,9 @@ Public Class OptimumColor
         Dim k As Integer = -1
         '透明色と同じ色があればその色を透明色として指定する
         For i As Integer = 0 To tableCount - 1
-            If transparentColor.B = tableR(i) AndAlso _
+            If transparentColor.R = tableR(i) AndAlso _
               transparentColor.G = tableG(i) AndAlso _
-              transparentColor.R = tableB(i) Then
+              transparentColor.B = tableB(i) Then
                 k = i
                 Exit For
             End If
@@ -178,6 +178,7 @@ Public Class OptimumColor
                         tableG(pos) = tableG(i)
                         tableB(pos) = tableB(i)
                         tableC(pos) = tableC(i)
+                        If i = k Then k = pos
                         pos += 1
                     End If
                 Next

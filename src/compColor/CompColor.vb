@@ -320,6 +320,7 @@ Public Class CompressColor
                 i = i + 1
             Next x
         Next y
+        bmp.Dispose()
     End Sub
 
     ''' <summary>
