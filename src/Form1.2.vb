@@ -60,7 +60,7 @@ Partial Public Class Form1
 
         ' A lower number typed in the box moves the capture back to that slot and overwrites it.
         maxC = integerVal(TextStillNext.Text)
-        If imageCount > maxC Then
+        If imageCount > maxC AndAlso maxC >= 1 Then
             imageCount = maxC
         End If
         ' イメージデータはトリミング前の大型データとして一旦保存してから、
@@ -216,7 +216,9 @@ Partial Public Class Form1
             ' repaints.
             Application.DoEvents()
             ' ラインをクリア 
-            PictureTrim.CreateGraphics().DrawImage(bmpOrg(TrackBarTrim.Value), 0, 0)
+            Using g As Graphics = PictureTrim.CreateGraphics()
+                g.DrawImage(bmpOrg(TrackBarTrim.Value), 0, 0)
+            End Using
             ' 縦左線 
             If TrackBarTrimLeft.Value <> 0 Then
                 ' Each guide line sits one pixel outside the kept area: column L-1 on the left and
@@ -387,7 +389,7 @@ Partial Public Class Form1
             End Select
         End While
         ' 数値部分へマイナス符号を反映
-        If Double.IsInfinity(dblVal) Then
+        If Double.IsInfinity(dblVal) OrElse dblVal > Integer.MaxValue Then
             Return 0
         Else
             If negativeFlag Then
@@ -582,6 +584,7 @@ Partial Public Class Form1
             ' moves 9 pixels. i drives the loop, so it still ends if the form refuses a height.
             i += CInt((openmax - Me.Height) / 10 + 1)
         Loop
+        Me.Height = openmax
 
     End Sub
     ' closeボタンクリック時の処理
@@ -593,6 +596,7 @@ Partial Public Class Form1
             ' Shrinks by the same easing steps down to the collapsed height of 194.
             WAR -= CInt((Me.Height - 194) / 10 + 1)
         Loop
+        Me.Height = 194
 
     End Sub
 

@@ -124,21 +124,22 @@ Partial Public Class Form1
                     Else
                         defaultSaveFileName = saveDialog.FileName + ".emf"
                     End If
-                    bmpTrim(TrackBarEdit.Value).Save(defaultSaveFileName, ImageFormat.Emf)
+                    saveMetafile(bmpTrim(TrackBarEdit.Value), defaultSaveFileName, ImageFormat.Emf)
                 Case 7
                     If selectedExt = ".exif" Then
                         defaultSaveFileName = saveDialog.FileName
                     Else
                         defaultSaveFileName = saveDialog.FileName + ".exif"
                     End If
-                    bmpTrim(TrackBarEdit.Value).Save(defaultSaveFileName, ImageFormat.Exif)
+                    ' EXIF files hold JPEG data, and there is no encoder for ImageFormat.Exif.
+                    bmpTrim(TrackBarEdit.Value).Save(defaultSaveFileName, ImageFormat.Jpeg)
                 Case 8
                     If selectedExt = ".wmf" Then
                         defaultSaveFileName = saveDialog.FileName
                     Else
                         defaultSaveFileName = saveDialog.FileName + ".wmf"
                     End If
-                    bmpTrim(TrackBarEdit.Value).Save(defaultSaveFileName, ImageFormat.Wmf)
+                    saveMetafile(bmpTrim(TrackBarEdit.Value), defaultSaveFileName, ImageFormat.Wmf)
             End Select
 
             ' The message shows the final name, including any extension that was added.
@@ -178,6 +179,63 @@ Partial Public Class Form1
             e.AddFrame(inBmp)
             e.Finish()
         End If
+    End Sub
+
+    '   EMF・WMF形式で保存（エンコーダが無いので、画像を DIB として描く記録を書く）
+    Private Shared Sub saveMetafile(ByVal inBmp As Bitmap, ByVal outName As String, ByVal format As ImageFormat)
+        Dim w As Integer = inBmp.Width
+        Dim h As Integer = inBmp.Height
+        ' 24 ビットの DIB：行は 4 バイト境界、下の行から並ぶ
+        Dim stride As Integer = ((w * 3 + 3) \ 4) * 4
+        Dim bits(stride * h - 1) As Byte
+        Dim locked As BitmapData = inBmp.LockBits(New Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb)
+        For y As Integer = 0 To h - 1
+            Runtime.InteropServices.Marshal.Copy(IntPtr.Add(locked.Scan0, y * locked.Stride), bits, (h - 1 - y) * stride, w * 3)
+        Next
+        inBmp.UnlockBits(locked)
+        Dim dibHeader() As Integer = {40, w, h, &H180001, 0, bits.Length, 0, 0, 0, 0}
+
+        Using bw As New IO.BinaryWriter(New IO.FileStream(outName, IO.FileMode.Create))
+            If format.Equals(ImageFormat.Emf) Then
+                ' EMR_HEADER, EMR_STRETCHDIBITS, EMR_EOF（枠は 0.01 mm 単位、96 dpi）
+                Dim recordSize As Integer = 80 + 40 + bits.Length
+                For Each v As Integer In {1, 88, 0, 0, w - 1, h - 1, 0, 0, w * 2540 \ 96 - 1, h * 2540 \ 96 - 1, _
+                                          &H464D4520, &H10000, 88 + recordSize + 20, 3, 1, 0, 0, 0, 960, 960, 254, 254, _
+                                          81, recordSize, 0, 0, w - 1, h - 1, 0, 0, 0, 0, w, h, 80, 40, 120, bits.Length, 0, &HCC0020, w, h}
+                    bw.Write(v)
+                Next
+                For Each v As Integer In dibHeader
+                    bw.Write(v)
+                Next
+                bw.Write(bits)
+                For Each v As Integer In {14, 20, 0, 16, 20}
+                    bw.Write(v)
+                Next
+            Else
+                ' 位置指定ヘッダ（96 単位／インチ）、META_HEADER、ウィンドウ原点と大きさ、META_STRETCHDIB、META_EOF
+                Dim recordWords As Integer = (28 + 40 + bits.Length) \ 2
+                Dim placeable() As Short = {&HCDD7S, &H9AC6S, 0, 0, 0, CShort(w), CShort(h), 96, 0, 0}
+                Dim checksum As Short = 0
+                For Each v As Short In placeable
+                    bw.Write(v)
+                    checksum = checksum Xor v
+                Next
+                bw.Write(checksum)
+                bw.Write(CShort(1)) : bw.Write(CShort(9)) : bw.Write(CShort(&H300))
+                bw.Write(9 + 5 + 5 + recordWords + 3) : bw.Write(CShort(0)) : bw.Write(recordWords) : bw.Write(CShort(0))
+                bw.Write(5) : bw.Write(CShort(&H20B)) : bw.Write(CShort(0)) : bw.Write(CShort(0))
+                bw.Write(5) : bw.Write(CShort(&H20C)) : bw.Write(CShort(h)) : bw.Write(CShort(w))
+                bw.Write(recordWords) : bw.Write(CShort(&HF43)) : bw.Write(&HCC0020) : bw.Write(CShort(0))
+                For Each v As Short In {CShort(h), CShort(w), 0, 0, CShort(h), CShort(w), 0, 0}
+                    bw.Write(v)
+                Next
+                For Each v As Integer In dibHeader
+                    bw.Write(v)
+                Next
+                bw.Write(bits)
+                bw.Write(3) : bw.Write(CShort(0))
+            End If
+        End Using
     End Sub
 
     '   JPG保存画質

@@ -21,6 +21,8 @@ Partial Public Class Form1
 
         fStart = selectFrameStartOrg
         fEnd = selectFrameEndOrg
+        If fStart > imageCountMax Then fStart = imageCountMax
+        If fEnd > imageCountMax Then fEnd = imageCountMax
 
         ' The upper bound is |start − end|, so the arrays hold one slot per selected frame. For
         ' example, start 3 and end 7 give slots 0 to 4.
@@ -74,6 +76,7 @@ Partial Public Class Form1
         End If
 
         '１枚の描画時間
+        If Not IsNumeric(TextEditFPS.Text) OrElse CSng(TextEditFPS.Text) <= 0 Then TextEditFPS.Text = "1"
         setGifDelaytime = CInt(1.0F / CSng(TextEditFPS.Text) * 1000.0F)
 
         '透過色
@@ -230,14 +233,17 @@ Partial Public Class Form1
 
         tmpQueueOrder = 0
 
-        For qcnt = 0 To UBound(queueFlag)
-            If queueFlag(qcnt) = True Then
-                queueFlag(qcnt) = False      'キューをクリア
-                tmpGifFrameOrder = queueFrame(qcnt)
-                tmpQueueOrder = qcnt          'GIF画像の作成を指示された
-                Exit For
-            End If
-        Next
+        ' The threads run at the same time, so each claims its entry under the lock.
+        SyncLock queueFlag
+            For qcnt = 0 To UBound(queueFlag)
+                If queueFlag(qcnt) = True Then
+                    queueFlag(qcnt) = False      'キューをクリア
+                    tmpGifFrameOrder = queueFrame(qcnt)
+                    tmpQueueOrder = qcnt          'GIF画像の作成を指示された
+                    Exit For
+                End If
+            Next
+        End SyncLock
 
         ' qcnt only reaches queueFlag.Length when the loop found no flagged entry.
         If qcnt < queueFlag.Length Then

@@ -42,14 +42,17 @@ Partial Public Class Form1
         Dim i As Integer
         Dim tFrame As Integer = 0
         Dim tQueue As Integer = 0
-        For i = 0 To queueFlag.Length - 1
-            If queueFlag(i) = True Then
-                queueFlag(i) = False
-                tFrame = queueFrame(i)
-                tQueue = i
-                Exit For
-            End If
-        Next
+        ' The threads run at the same time, so each claims its entry under the lock.
+        SyncLock queueFlag
+            For i = 0 To queueFlag.Length - 1
+                If queueFlag(i) = True Then
+                    queueFlag(i) = False
+                    tFrame = queueFrame(i)
+                    tQueue = i
+                    Exit For
+                End If
+            Next
+        End SyncLock
         If i < queueFlag.Length Then
             Dim comp As Bitmap = compBmp(tFrame)
             Dim tBmp As New Bitmap(comp.Width, comp.Height)
@@ -159,7 +162,8 @@ Partial Public Class Form1
                 Dim tGra As Graphics = Graphics.FromImage(tBmp)
                 tGra.DrawImage(compBmp(t1), rectTmp, rectComp, GraphicsUnit.Pixel)
                 tGra.Dispose()
-                compBmp(t1) = tBmp.Clone
+                compBmp(t1).Dispose()
+                compBmp(t1) = tBmp
             Next
             setGifImagesize = New Size(tk2 - ti2 + 1, tl2 - tj2 + 1)
         End If
@@ -207,14 +211,17 @@ Partial Public Class Form1
         Dim i As Integer
         Dim tFrame As Integer = 0
         Dim tQueue As Integer = 0
-        For i = 0 To queueFlag.Length - 1
-            If queueFlag(i) = True Then
-                queueFlag(i) = False
-                tFrame = queueFrame(i)
-                tQueue = i
-                Exit For
-            End If
-        Next
+        ' The threads run at the same time, so each claims its entry under the lock.
+        SyncLock queueFlag
+            For i = 0 To queueFlag.Length - 1
+                If queueFlag(i) = True Then
+                    queueFlag(i) = False
+                    tFrame = queueFrame(i)
+                    tQueue = i
+                    Exit For
+                End If
+            Next
+        End SyncLock
         If i < queueFlag.Length Then
             'アニメーションGIFヘッダー設定とフレーム追加作業
             Dim gif As New animatedGif.AnimatedGifEncoder2
@@ -305,14 +312,17 @@ Partial Public Class Form1
         Dim i As Integer
         Dim tFrame As Integer = 0
         Dim tQueue As Integer = 0
-        For i = 0 To queueFlag.Length - 1
-            If queueFlag(i) = True Then
-                queueFlag(i) = False
-                tFrame = queueFrame(i)
-                tQueue = i
-                Exit For
-            End If
-        Next
+        ' The threads run at the same time, so each claims its entry under the lock.
+        SyncLock queueFlag
+            For i = 0 To queueFlag.Length - 1
+                If queueFlag(i) = True Then
+                    queueFlag(i) = False
+                    tFrame = queueFrame(i)
+                    tQueue = i
+                    Exit For
+                End If
+            Next
+        End SyncLock
         If i < queueFlag.Length Then
 
             'アニメーションGIFヘッダー設定とフレーム追加作業
@@ -408,12 +418,13 @@ Partial Public Class Form1
         Dim upTitle As String = Me.TextAmebaTitle.Text  'イメージ画像タイトル
 
         If upTitle = "" Then
-            upTitle = "STRIDER" & Now.Year.ToString("0###") _
-                    & Now.Month.ToString("0#") _
-                    & Now.Day.ToString("0#") _
-                    & Now.Hour.ToString("0#") _
-                    & Now.Minute.ToString("0#") _
-                    & Now.Second.ToString("0#")
+            Dim stamp As Date = Now
+            upTitle = "STRIDER" & stamp.Year.ToString("0###") _
+                    & stamp.Month.ToString("0#") _
+                    & stamp.Day.ToString("0#") _
+                    & stamp.Hour.ToString("0#") _
+                    & stamp.Minute.ToString("0#") _
+                    & stamp.Second.ToString("0#")
         End If
 
         Me.ButtonAmebaUpload.Enabled = False
@@ -572,6 +583,7 @@ Partial Public Class Form1
         Dim boundary As String = System.Environment.TickCount.ToString()
 
         Dim progressPosition As Integer = 0
+        Dim fileStream As System.IO.FileStream = Nothing
 
         Try
             Dim req As System.Net.HttpWebRequest = CType(System.Net.WebRequest.Create(targetUrl), System.Net.HttpWebRequest)
@@ -614,7 +626,7 @@ Partial Public Class Form1
 
 
             'アップロードするファイルを開く
-            Dim fileStream As New System.IO.FileStream(FilePath, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+            fileStream = New System.IO.FileStream(FilePath, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
 
             'POSTデータ全体のサイズを指定
@@ -660,6 +672,7 @@ Partial Public Class Form1
 
             Return sourceCode
         Catch err As Exception
+            If fileStream IsNot Nothing Then fileStream.Close()
             MessageBox.Show(Me, "アメーバにアップロード出来ませんでした" & vbNewLine & _
                             err.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return ""

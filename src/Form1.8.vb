@@ -137,7 +137,8 @@ Partial Public Class Form1
 		' timestamp and the chosen extension.
 		If TextFtpFilename.Text = "" Then
 			'空だった場合に ファイル名をつける
-			targetFilename = "STRIDER" & Now.Year.ToString("0###") & Now.Month.ToString("0#") & Now.Day.ToString("0#") & Now.Hour.ToString("0#") & Now.Minute.ToString("0#") & Now.Second.ToString("0#") & ext
+			Dim stamp As Date = Now
+			targetFilename = "STRIDER" & stamp.Year.ToString("0###") & stamp.Month.ToString("0#") & stamp.Day.ToString("0#") & stamp.Hour.ToString("0#") & stamp.Minute.ToString("0#") & stamp.Second.ToString("0#") & ext
 
 		Else
 			'文字列の先頭が"/"だったら削除
@@ -148,7 +149,7 @@ Partial Public Class Form1
 				Application.DoEvents()
 			End If
 			'文字列の末尾が"/"だったら削除
-			If TextFtpFilename.Text.Substring(TextFtpFilename.Text.Length - 1, 1) = "/" Then
+			If TextFtpFilename.Text.EndsWith("/") Then
 				TextFtpFilename.Text = TextFtpFilename.Text.Substring(0, TextFtpFilename.Text.Length - 1)
 				Application.DoEvents()
 			End If
@@ -161,6 +162,8 @@ Partial Public Class Form1
 
 		'転送バイト数の宣言
 		Dim ttlB As Integer = 0
+		Dim ftpReq As System.Net.FtpWebRequest = Nothing
+		Dim fs As System.IO.FileStream = Nothing
 
 		' Login, transfer and server errors all land in Catch. Either way, the status is reset and
 		' the button is re-enabled afterwards.
@@ -169,7 +172,7 @@ Partial Public Class Form1
 			showInformationFtp("FTPログイン処理中")
 
 			'FtpWebRequestの作成
-			Dim ftpReq As System.Net.FtpWebRequest = DirectCast(System.Net.WebRequest.Create(uri), System.Net.FtpWebRequest)
+			ftpReq = DirectCast(System.Net.WebRequest.Create(uri), System.Net.FtpWebRequest)
 			'ログイン情報を設定
 			ftpReq.Credentials = New System.Net.NetworkCredential(TextFtpUser.Text, TextFtpPassword.Text)
 			'ファイルのアップロードを指定
@@ -190,7 +193,7 @@ Partial Public Class Form1
 			'要求するストリームを取得
 			Dim reqStrm As System.IO.Stream = ftpReq.GetRequestStream()
 			'ファイルを開く
-			Dim fs As New System.IO.FileStream(uploadName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
+			fs = New System.IO.FileStream(uploadName, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
 			'ファイルから読み込み、送信する
 			Dim bytes(1023) As Byte
@@ -228,6 +231,8 @@ Partial Public Class Form1
 			MessageBox.Show(Me, welcomeMsg, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 		Catch ex As Exception
+			If fs IsNot Nothing Then fs.Close()
+			If ftpReq IsNot Nothing Then ftpReq.Abort()
 			'エラー時メッセージ
 			MessageBox.Show(Me, "FTPアップロード出来ませんでした" & vbCrLf & ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End Try

@@ -10,7 +10,7 @@ Partial Public Class Form1
         ' GIF playback is stopped before a new capture starts.
         TimerAnima.Enabled = False
         '各変数に値を設定する
-        If Not IsNumeric(Text_fps.Text) Then Text_fps.Text = "15"
+        If Not IsNumeric(Text_fps.Text) OrElse CSng(Text_fps.Text) <= 0 Then Text_fps.Text = "15"
         If Not IsNumeric(Text_sec.Text) Then Text_sec.Text = "1"
         ' The capture interval is 1000 divided by the fps, rounded by CInt. For example 15 fps
         ' gives 1/15*1000 = 66.67, so 67 ms.
@@ -281,10 +281,12 @@ Partial Public Class Form1
         Dim imgNo As Integer = integerVal(TextEditStart.Text)
         'プレビュー開始コマの設定
         If imgNo < 1 Then imgNo = 1
+        If imgNo > imageCountMax Then imgNo = imageCountMax
         Me.PictureEdit.Width = bmpTrim(imgNo).Width
         Me.PictureEdit.Height = bmpTrim(imgNo).Height
         'プレビュー表示間隔の設定
         Dim frameInterval As Integer
+        If Not IsNumeric(TextEditFPS.Text) OrElse CSng(TextEditFPS.Text) <= 0 Then TextEditFPS.Text = "1"
         frameInterval = CInt(1000 / CSng(TextEditFPS.Text))
         ' Timer.Interval rejects values below 1. This happens when the fps rounds the interval to
         ' 0, that is, above 2000 fps.
@@ -293,7 +295,7 @@ Partial Public Class Form1
             TextEditFPS.Text = "1"
         End If
         TimerPreview.Interval = frameInterval
-        imageCountPreview = integerVal(TextEditStart.Text)  '次に表示するコマを設定
+        imageCountPreview = imgNo  '次に表示するコマを設定
         TimerPreview.Enabled = True
     End Sub
     '編集部のプレビューの停止
@@ -305,7 +307,9 @@ Partial Public Class Form1
     Private Sub TimerPreview_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerPreview.Tick
 
         If Not bmpTrim(imageCountPreview) Is Nothing Then
-            PictureEdit.CreateGraphics.DrawImage(bmpTrim(imageCountPreview), 0, 0)
+            Using g As Graphics = PictureEdit.CreateGraphics
+                g.DrawImage(bmpTrim(imageCountPreview), 0, 0)
+            End Using
             TrackBarEdit.Value = imageCountPreview
         End If
 
@@ -421,6 +425,7 @@ Partial Public Class Form1
             'エラーダイアログ
             MessageBox.Show(Me, "GIFアニメーションファイルが作成できませんでした。", _
             APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            editEnable(True)
         End If
         showTitle("")
     End Sub
@@ -471,6 +476,7 @@ Partial Public Class Form1
         Else
             'エラーダイアログ
             MessageBox.Show(Me, "GIFアニメーションファイルが作成できませんでした。", APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            editEnable(True)
         End If
         showTitle("")
     End Sub
@@ -596,28 +602,32 @@ Partial Public Class Form1
     Private Sub makeTmpFilenameAnimaGIF()
         ' The name is built from the current time down to the millisecond, each part zero-padded.
         ' Two calls in the same millisecond give the same name.
-        tmpAnimaGifName = tmpDirectory & "\anima" & Now.Year.ToString("0###") & Now.Month.ToString("0#") & Now.Day.ToString("0#") & Now.Hour.ToString("0#") & Now.Minute.ToString("0#") & Now.Second.ToString("0#") & Now.Millisecond.ToString("0##") & ".gif"
+        Dim stamp As Date = Now
+        tmpAnimaGifName = tmpDirectory & "\anima" & stamp.Year.ToString("0###") & stamp.Month.ToString("0#") & stamp.Day.ToString("0#") & stamp.Hour.ToString("0#") & stamp.Minute.ToString("0#") & stamp.Second.ToString("0#") & stamp.Millisecond.ToString("0##") & ".gif"
         '一時テンポラリファイルの記録
         makeTmpFilelog(tmpAnimaGifName)
     End Sub
 
     ''静止gifの一時保存ファイル名を作成する
     Private Sub makeTmpFilenameStillGIF()
-        tmpStillGifName = tmpDirectory & "\still" & Now.Year.ToString("0###") & Now.Month.ToString("0#") & Now.Day.ToString("0#") & Now.Hour.ToString("0#") & Now.Minute.ToString("0#") & Now.Second.ToString("0#") & Now.Millisecond.ToString("0##") & ".gif"
+        Dim stamp As Date = Now
+        tmpStillGifName = tmpDirectory & "\still" & stamp.Year.ToString("0###") & stamp.Month.ToString("0#") & stamp.Day.ToString("0#") & stamp.Hour.ToString("0#") & stamp.Minute.ToString("0#") & stamp.Second.ToString("0#") & stamp.Millisecond.ToString("0##") & ".gif"
         '一時テンポラリファイルの記録
         makeTmpFilelog(tmpStillGifName)
     End Sub
 
     ''PNG保存における静止画一時保存ファイル名を作成する
     Private Sub makeTmpFilenameStillPNG()
-        tmpStillPngName = tmpDirectory & "\still" & Now.Year.ToString("0###") & Now.Month.ToString("0#") & Now.Day.ToString("0#") & Now.Hour.ToString("0#") & Now.Minute.ToString("0#") & Now.Second.ToString("0#") & Now.Millisecond.ToString("0##") & ".png"
+        Dim stamp As Date = Now
+        tmpStillPngName = tmpDirectory & "\still" & stamp.Year.ToString("0###") & stamp.Month.ToString("0#") & stamp.Day.ToString("0#") & stamp.Hour.ToString("0#") & stamp.Minute.ToString("0#") & stamp.Second.ToString("0#") & stamp.Millisecond.ToString("0##") & ".png"
         '一時テンポラリファイルの記録
         makeTmpFilelog(tmpStillPngName)
     End Sub
 
     ''JPEG保存における静止画一時保存ファイル名を作成する
     Private Sub makeTmpFilenameStillJPG()
-        tmpStillJpgName = tmpDirectory & "\still" & Now.Year.ToString("0###") & Now.Month.ToString("0#") & Now.Day.ToString("0#") & Now.Hour.ToString("0#") & Now.Minute.ToString("0#") & Now.Second.ToString("0#") & Now.Millisecond.ToString("0##") & ".jpg"
+        Dim stamp As Date = Now
+        tmpStillJpgName = tmpDirectory & "\still" & stamp.Year.ToString("0###") & stamp.Month.ToString("0#") & stamp.Day.ToString("0#") & stamp.Hour.ToString("0#") & stamp.Minute.ToString("0#") & stamp.Second.ToString("0#") & stamp.Millisecond.ToString("0##") & ".jpg"
         '一時テンポラリファイルの記録
         makeTmpFilelog(tmpStillJpgName)
     End Sub
@@ -633,13 +643,13 @@ Partial Public Class Form1
     '一時ファイルを記録をもとに削除する
     Private Sub unlinkTmpFilelog()
         If File.Exists(tmpDirectory & "\strider_tmpfilelog.txt") Then
-            Dim sr As New StreamReader(tmpDirectory & "\strider_tmpfilelog.txt")
-            ' Listed files that no longer exist are skipped. The log itself is deleted last.
-            While sr.Peek() >= 0
-                Dim tmpfile As String = sr.ReadLine()
-                If File.Exists(tmpfile) Then File.Delete(tmpfile)
-            End While
-            sr.Close()
+            Using sr As New StreamReader(tmpDirectory & "\strider_tmpfilelog.txt")
+                ' Listed files that no longer exist are skipped. The log itself is deleted last.
+                While sr.Peek() >= 0
+                    Dim tmpfile As String = sr.ReadLine()
+                    If File.Exists(tmpfile) Then File.Delete(tmpfile)
+                End While
+            End Using
             If File.Exists(tmpDirectory & "\strider_tmpfilelog.txt") Then File.Delete(tmpDirectory & "\strider_tmpfilelog.txt")
         End If
     End Sub
@@ -661,6 +671,7 @@ Partial Public Class Form1
         Try
             animatedImage = New Bitmap(giffilename)
         Catch ex As Exception
+            animatedImage = Nothing
             MessageBox.Show(Me, "アニメーションGIFファイルが再生できません。" & ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
@@ -770,6 +781,7 @@ Partial Public Class Form1
         hDCw = GetWindowDC(GetDesktopWindow())
         animaTransparentColor = GetPixel(hDCw, _
         Cursor.Position.X, Cursor.Position.Y)
+        ReleaseDC(GetDesktopWindow(), hDCw)
         LabelEditTransparent.ForeColor = _
         Color.FromArgb(animaTransparentColor And &HFF, _
         (animaTransparentColor And &HFF00) >> 8, _

@@ -68,6 +68,11 @@ Public Class CaptureTests
         Assert.True(form.Text_fps.Enabled)
         Assert.False(form.TimerCapture.Enabled)
         Assert.False(form.TimerWait.Enabled)
+        ' An fps of 0 falls back to 15.
+        form.Text_fps.Text = "0"
+        Answering(Sub() form.ButtonCap_Click(Nothing, EventArgs.Empty))
+        Assert.Equal("15", form.Text_fps.Text)
+        Assert.Equal(67, form.TimerCapture.Interval)
     End Sub
 
     <Fact>
@@ -79,12 +84,16 @@ Public Class CaptureTests
 
         form.TextStillNext.Text = "2"
         CaptureStills(form, Picture(40, 30, Color.Blue, Color.Blue, Rectangle.Empty))
+        ' An empty box takes the next free slot.
+        form.TextStillNext.Text = ""
+        CaptureStills(form, Picture(40, 30, Color.Green, Color.Green, Rectangle.Empty))
 
         Dim frames As Bitmap() = CType(Field(form, "bmpOrg"), Bitmap())
         Assert.Equal(Color.Red.ToArgb(), frames(1).GetPixel(5, 5).ToArgb())
         Assert.Equal(Color.Blue.ToArgb(), frames(2).GetPixel(5, 5).ToArgb())
         Assert.Equal(Color.Red.ToArgb(), frames(3).GetPixel(5, 5).ToArgb())
-        Assert.Equal("3", form.TextStillNext.Text)
-        Assert.Equal("3", form.LabelTrimCountMax.Text)
+        Assert.Equal(Color.Green.ToArgb(), frames(4).GetPixel(5, 5).ToArgb())
+        Assert.Equal("5", form.TextStillNext.Text)
+        Assert.Equal("4", form.LabelTrimCountMax.Text)
     End Sub
 End Class

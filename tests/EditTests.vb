@@ -52,6 +52,17 @@ Public Class EditTests
         CallPrivate(form, "TrackBarEditBackColor_Scroll", Nothing, EventArgs.Empty)
         Assert.Equal(Color.Black, form.TabPageEdit.BackColor)
         Assert.Equal("背景色：5", form.LabelEditBackColor.Text)
+
+        ' A start past the last frame begins at the last one, and an empty fps plays at 1.
+        form.TextEditStart.Text = "50"
+        form.TextEditFPS.Text = ""
+        form.TrackBarEdit.Value = 1
+        Click(form, "ButtonEditPreview_Click")
+        form.TimerPreview.Enabled = False
+        Assert.Equal(1000, form.TimerPreview.Interval)
+        Assert.Equal("1", form.TextEditFPS.Text)
+        CallPrivate(form, "TimerPreview_Tick", Nothing, EventArgs.Empty)
+        Assert.Equal(3, form.TrackBarEdit.Value)
     End Sub
 
     <Fact>
@@ -75,13 +86,15 @@ Public Class EditTests
             Dim saved As String = Path.Combine(folder, c.Saved)
             Assert.Equal({saved & " で保存しました"}, texts)
             Assert.True(File.Exists(saved), saved)
-            If {"BMP", "PNG", "GIF", "JPEG", "TIFF"}.Contains(c.Kind) Then
-                Using image As New Bitmap(saved)
-                    Assert.Equal(c.Format.Guid, image.RawFormat.Guid)
+            ' EXIF holds JPEG data. libgdiplus reads the header of a metafile but does not play its
+            ' bitmap record, so EMF and WMF are checked as metafiles only.
+            Using image As Image = Image.FromFile(saved)
+                Assert.Equal(If(c.Kind = "EXIF", ImageFormat.Jpeg, c.Format).Guid, image.RawFormat.Guid)
+                If TypeOf image Is Bitmap Then
                     Assert.Equal(New Size(40, 30), image.Size)
-                    Assert.InRange(image.GetPixel(20, 15).R, 200, 255)
-                End Using
-            End If
+                    Assert.InRange(CType(image, Bitmap).GetPixel(20, 15).R, 200, 255)
+                End If
+            End Using
         Next
     End Sub
 

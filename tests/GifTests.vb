@@ -8,7 +8,13 @@ Public Class GifTests
 
     ''' <summary>Frame count, size, a pixel of each frame and its delay (1/100 s), read back with System.Drawing.</summary>
     Private Shared Sub AssertClip(ByVal fileName As String, ByVal spots As Color(), ByVal delay As Integer, Optional ByVal thinnedOut As Boolean = False)
-        Using gif As New Bitmap(fileName)
+        ' libgdiplus reads a frame left in place (disposal 1) with the previous frame's palette
+        ' indices under its transparent pixels, so each frame is read as if disposed (2).
+        Dim bytes As Byte() = File.ReadAllBytes(fileName)
+        For i As Integer = 0 To bytes.Length - 4
+            If bytes(i) = &H21 AndAlso bytes(i + 1) = &HF9 AndAlso bytes(i + 2) = 4 Then bytes(i + 3) = CByte((bytes(i + 3) And &HE3) Or 8)
+        Next
+        Using gif As New Bitmap(New MemoryStream(bytes))
             Assert.Equal(spots.Length, gif.GetFrameCount(FrameDimension.Time))
             Assert.Equal(New Size(40, 30), gif.Size)
             For i As Integer = 0 To spots.Length - 1
@@ -50,12 +56,15 @@ Public Class GifTests
     Public Sub OptimisedClipShowsWholeFramesOverThePreviousOnes()
         Dim form As strider.Form1 = NewForm1()
         CaptureStills(form, Frames)
+        form.TextEditFPS.Text = "0"
 
         Click(form, "ButtonEditMakeComp_Click")
 
         Dim fileName As String = CStr(Field(form, "tmpAnimaGifName"))
-        ' Pixels equal to the previous frame's are transparent, and each frame is left in place.
-        AssertClip(fileName, {Color.Red, Color.Blue, Color.Green}, 10, thinnedOut:=True)
+        ' Pixels equal to the previous frame's are transparent, and each frame is left in place. An
+        ' fps of 0 falls back to 1.
+        Assert.Equal("1", form.TextEditFPS.Text)
+        AssertClip(fileName, {Color.Red, Color.Blue, Color.Green}, 100, thinnedOut:=True)
         Dim bytes As Byte() = File.ReadAllBytes(fileName)
         Dim disposals As New List(Of Integer)
         For i As Integer = 0 To bytes.Length - 4
@@ -68,7 +77,13 @@ Public Class GifTests
     Public Sub SaveCopiesTheClipAndAddsGif()
         Dim form As strider.Form1 = NewForm1()
         CaptureStills(form, Frames)
+        ' A start past the last frame is made from the last one, here backwards to the first.
+        form.TextEditStart.Text = "50"
+        form.TextEditEnd.Text = "1"
         Click(form, "ButtonEditMake_Click")
+        Using gif As New Bitmap(CStr(Field(form, "tmpAnimaGifName")))
+            Assert.Equal(3, gif.GetFrameCount(FrameDimension.Time))
+        End Using
         Dim target As String = Path.Combine(Path.GetTempPath(), "strider-test-save")
         File.Delete(target & ".gif")
 

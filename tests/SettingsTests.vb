@@ -35,12 +35,12 @@ Public Class SettingsTests
 
         Dim open As Integer = Math.Max(265 + form.PictureTrim.Height, 275)
         Click(form, "LabelOpen_Click")
-        Assert.InRange(form.Height, open - 2, open - 1)
+        Assert.Equal(open, form.Height)
         Click(form, "LabelClose_Click")
-        Assert.InRange(form.Height, 195, 196)
+        Assert.Equal(194, form.Height)
 
         form.TabControl1.SelectedIndex = 4
-        Assert.InRange(form.Height, open - 2, open - 1)
+        Assert.Equal(open, form.Height)
     End Sub
 End Class
 
