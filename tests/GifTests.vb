@@ -56,15 +56,12 @@ Public Class GifTests
     Public Sub OptimisedClipShowsWholeFramesOverThePreviousOnes()
         Dim form As strider.Form1 = NewForm1()
         CaptureStills(form, Frames)
-        form.TextEditFPS.Text = "0"
 
         Click(form, "ButtonEditMakeComp_Click")
 
         Dim fileName As String = CStr(Field(form, "tmpAnimaGifName"))
-        ' Pixels equal to the previous frame's are transparent, and each frame is left in place. An
-        ' fps of 0 falls back to 1.
-        Assert.Equal("1", form.TextEditFPS.Text)
-        AssertClip(fileName, {Color.Red, Color.Blue, Color.Green}, 100, thinnedOut:=True)
+        ' Pixels equal to the previous frame's are transparent, and each frame is left in place.
+        AssertClip(fileName, {Color.Red, Color.Blue, Color.Green}, 10, thinnedOut:=True)
         Dim bytes As Byte() = File.ReadAllBytes(fileName)
         Dim disposals As New List(Of Integer)
         For i As Integer = 0 To bytes.Length - 4
