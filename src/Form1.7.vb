@@ -163,7 +163,8 @@ Partial Public Class Form1
                 tGra.DrawImage(compBmp(t1), rectTmp, rectComp, GraphicsUnit.Pixel)
                 tGra.Dispose()
                 compBmp(t1).Dispose()
-                compBmp(t1) = tBmp
+                compBmp(t1) = tBmp.Clone
+                tBmp.Dispose()
             Next
             setGifImagesize = New Size(tk2 - ti2 + 1, tl2 - tj2 + 1)
         End If
