@@ -193,27 +193,25 @@ Partial Public Class Form1
             Runtime.InteropServices.Marshal.Copy(IntPtr.Add(locked.Scan0, y * locked.Stride), bits, (h - 1 - y) * stride, w * 3)
         Next
         inBmp.UnlockBits(locked)
-        Dim dibHeader() As Integer = {40, w, h, &H180001, 0, bits.Length, 0, 0, 0, 0}
+        ' BITMAPINFOHEADER と画素：両形式の記録が同じものを持つ
+        Dim dib() As Byte = New Integer() {40, w, h, &H180001, 0, bits.Length, 0, 0, 0, 0}.SelectMany(AddressOf BitConverter.GetBytes).Concat(bits).ToArray()
 
         Using bw As New IO.BinaryWriter(New IO.FileStream(outName, IO.FileMode.Create))
             If format.Equals(ImageFormat.Emf) Then
                 ' EMR_HEADER, EMR_STRETCHDIBITS, EMR_EOF（枠は 0.01 mm 単位、96 dpi）
-                Dim recordSize As Integer = 80 + 40 + bits.Length
+                Dim recordSize As Integer = 80 + dib.Length
                 For Each v As Integer In {1, 88, 0, 0, w - 1, h - 1, 0, 0, w * 2540 \ 96 - 1, h * 2540 \ 96 - 1, _
                                           &H464D4520, &H10000, 88 + recordSize + 20, 3, 1, 0, 0, 0, 960, 960, 254, 254, _
                                           81, recordSize, 0, 0, w - 1, h - 1, 0, 0, 0, 0, w, h, 80, 40, 120, bits.Length, 0, &HCC0020, w, h}
                     bw.Write(v)
                 Next
-                For Each v As Integer In dibHeader
-                    bw.Write(v)
-                Next
-                bw.Write(bits)
+                bw.Write(dib)
                 For Each v As Integer In {14, 20, 0, 16, 20}
                     bw.Write(v)
                 Next
             Else
                 ' 位置指定ヘッダ（96 単位／インチ）、META_HEADER、ウィンドウ原点と大きさ、META_STRETCHDIB、META_EOF
-                Dim recordWords As Integer = (28 + 40 + bits.Length) \ 2
+                Dim recordWords As Integer = (28 + dib.Length) \ 2
                 Dim placeable() As Short = {&HCDD7S, &H9AC6S, 0, 0, 0, CShort(w), CShort(h), 96, 0, 0}
                 Dim checksum As Short = 0
                 For Each v As Short In placeable
@@ -229,10 +227,7 @@ Partial Public Class Form1
                 For Each v As Short In {CShort(h), CShort(w), 0, 0, CShort(h), CShort(w), 0, 0}
                     bw.Write(v)
                 Next
-                For Each v As Integer In dibHeader
-                    bw.Write(v)
-                Next
-                bw.Write(bits)
+                bw.Write(dib)
                 bw.Write(3) : bw.Write(CShort(0))
             End If
         End Using
