@@ -1,4 +1,4 @@
-' Stand-in for the three addresses of the Ameba blog service that strider calls (src/Form1.7.vb),
+' Stand-in for the three addresses of the Ameba blog service that strider calls (src/Form1.GifBuildAndAmeba.vb),
 ' for tries and tests on this machine; it is no sign-in service. strider reaches it as its HTTP
 ' proxy (http_proxy=http://127.0.0.1:PORT/), so the code's addresses stay as written:
 '   GET  http://www.ameba.jp/                         a page
