@@ -161,7 +161,7 @@ Partial Public Class Form1
 		Dim uri As New Uri("ftp://" & TextFtpHost.Text & TextFtpDirectory.Text & targetFilename)
 
 		'転送バイト数の宣言
-		Dim ttlB As Integer = 0
+		Dim totalBytes As Integer = 0
 		Dim ftpReq As System.Net.FtpWebRequest = Nothing
 		Dim fs As System.IO.FileStream = Nothing
 
@@ -198,17 +198,17 @@ Partial Public Class Form1
 			'ファイルから読み込み、送信する
 			Dim bytes(1023) As Byte
 			Dim res As System.Net.FtpWebResponse
-			Dim welcomeMsg As String
+			Dim statusMsg As String
 			Do
 				' Read returns 0 only at end of file. Earlier reads may return fewer than 1,024
 				' bytes, so only count bytes are sent.
 				Dim count As Integer = fs.Read(bytes, 0, bytes.Length)
 				If count = 0 Then Exit Do
 				reqStrm.Write(bytes, 0, count)
-				ttlB += count
+				totalBytes += count
 				' With 1,024-byte chunks, the count grows 1,024, 2,048, 3,072 and so on, and each
 				' step repaints the label.
-				showInformationFtp("データアップロード " & ttlB.ToString("#,##0"))
+				showInformationFtp("データアップロード " & totalBytes.ToString("#,##0"))
 			Loop
 
 			'閉じる
@@ -220,7 +220,7 @@ Partial Public Class Form1
 			'要求に対する応答を取得
 			res = DirectCast(ftpReq.GetResponse(), System.Net.FtpWebResponse)
 			'サーバーから送信された文字列を取得する（失敗のときは例外が発生する）
-			welcomeMsg = CStr(res.StatusCode) & ":" & res.StatusDescription
+			statusMsg = CStr(res.StatusCode) & ":" & res.StatusDescription
 			'閉じる
 			res.Close()
 
@@ -228,7 +228,7 @@ Partial Public Class Form1
 			showInformationFtp("データアップロード完了")
 
 			'成功時メッセージ
-			MessageBox.Show(Me, welcomeMsg, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
+			MessageBox.Show(Me, statusMsg, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Information)
 
 		Catch ex As Exception
 			If fs IsNot Nothing Then fs.Close()

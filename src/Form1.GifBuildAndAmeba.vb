@@ -17,7 +17,7 @@ Partial Public Class Form1
 #End Region 'Win32API
 
 #Region "フォーム処理"
-    Private Sub Fuchidori2(ByVal cnt As Integer)
+    Private Sub FuchidoriPass(ByVal cnt As Integer)
         Dim i As Integer
         For i = 0 To queueFrame.Length - 1
             animaGifBufOk(i) = False
@@ -100,73 +100,73 @@ Partial Public Class Form1
         If Me.CheckEditTransparentFlag.Checked = True AndAlso _
             Me.CheckEditTrimmingFlag.Checked = True Then
             'トリミング処理（透過色）
-            Dim ti2 As Integer = compBmpW - 2
-            Dim tj2 As Integer = compBmpH - 2
-            Dim tk2 As Integer = 1
-            Dim tl2 As Integer = 1
-            Dim j As Integer
-            Dim k As Integer
-            Dim t1 As Integer
-            For t1 = fStart To fEnd Step stepNum
-                Call showInformation("自動透過トリミング処理中(1): " & t1.ToString)
+            Dim trimLeft As Integer = compBmpW - 2
+            Dim trimTop As Integer = compBmpH - 2
+            Dim trimRight As Integer = 1
+            Dim trimBottom As Integer = 1
+            Dim x As Integer
+            Dim y As Integer
+            Dim frame As Integer
+            For frame = fStart To fEnd Step stepNum
+                Call showInformation("自動透過トリミング処理中(1): " & frame.ToString)
                 Dim flag As Boolean = False
-                For j = 0 To ti2
-                    For k = 0 To compBmpH - 1
-                        If compBmp(t1).GetPixel(j, k) <> setGifTransparent Then
+                For x = 0 To trimLeft
+                    For y = 0 To compBmpH - 1
+                        If compBmp(frame).GetPixel(x, y) <> setGifTransparent Then
                             flag = True
                             Exit For
                         End If
                     Next
                     If flag = True Then Exit For
                 Next
-                If ti2 > j Then ti2 = j
+                If trimLeft > x Then trimLeft = x
                 flag = False
-                For k = 0 To tj2
-                    For j = 0 To compBmpW - 1
-                        If compBmp(t1).GetPixel(j, k) <> setGifTransparent Then
+                For y = 0 To trimTop
+                    For x = 0 To compBmpW - 1
+                        If compBmp(frame).GetPixel(x, y) <> setGifTransparent Then
                             flag = True
                             Exit For
                         End If
                     Next
                     If flag = True Then Exit For
                 Next
-                If tj2 > k Then tj2 = k
+                If trimTop > y Then trimTop = y
                 flag = False
-                For j = compBmpW - 1 To tk2 Step -1
-                    For k = 0 To compBmpH - 1
-                        If compBmp(t1).GetPixel(j, k) <> setGifTransparent Then
+                For x = compBmpW - 1 To trimRight Step -1
+                    For y = 0 To compBmpH - 1
+                        If compBmp(frame).GetPixel(x, y) <> setGifTransparent Then
                             flag = True
                             Exit For
                         End If
                     Next
                     If flag = True Then Exit For
                 Next
-                If tk2 < j Then tk2 = j
+                If trimRight < x Then trimRight = x
                 flag = False
-                For k = compBmpH - 1 To tl2 Step -1
-                    For j = 0 To compBmpW - 1
-                        If compBmp(t1).GetPixel(j, k) <> setGifTransparent Then
+                For y = compBmpH - 1 To trimBottom Step -1
+                    For x = 0 To compBmpW - 1
+                        If compBmp(frame).GetPixel(x, y) <> setGifTransparent Then
                             flag = True
                             Exit For
                         End If
                     Next
                     If flag = True Then Exit For
                 Next
-                If tl2 < k Then tl2 = k
+                If trimBottom < y Then trimBottom = y
             Next
-            Dim rectComp As New Rectangle(ti2, tj2, tk2 - ti2 + 1, tl2 - tj2 + 1)
+            Dim rectComp As New Rectangle(trimLeft, trimTop, trimRight - trimLeft + 1, trimBottom - trimTop + 1)
             Dim rectTmp As New Rectangle(0, 0, rectComp.Width, rectComp.Height)
-            For t1 = fStart To fEnd Step stepNum
-                Call showInformation("自動透過トリミング処理中(2): " & t1.ToString)
-                Dim tBmp As New Bitmap(tk2 - ti2 + 1, tl2 - tj2 + 1)
+            For frame = fStart To fEnd Step stepNum
+                Call showInformation("自動透過トリミング処理中(2): " & frame.ToString)
+                Dim tBmp As New Bitmap(trimRight - trimLeft + 1, trimBottom - trimTop + 1)
                 Dim tGra As Graphics = Graphics.FromImage(tBmp)
-                tGra.DrawImage(compBmp(t1), rectTmp, rectComp, GraphicsUnit.Pixel)
+                tGra.DrawImage(compBmp(frame), rectTmp, rectComp, GraphicsUnit.Pixel)
                 tGra.Dispose()
-                compBmp(t1).Dispose()
-                compBmp(t1) = tBmp.Clone
+                compBmp(frame).Dispose()
+                compBmp(frame) = tBmp.Clone
                 tBmp.Dispose()
             Next
-            setGifImagesize = New Size(tk2 - ti2 + 1, tl2 - tj2 + 1)
+            setGifImagesize = New Size(trimRight - trimLeft + 1, trimBottom - trimTop + 1)
         End If
     End Sub
     Private Sub MakeGifAnimation()

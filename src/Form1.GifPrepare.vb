@@ -103,7 +103,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub preMake2()
+    Private Sub preMakeComp()
         Call showInformation("透過色設定開始")
 
         '透過色
@@ -164,8 +164,8 @@ Partial Public Class Form1
 
         Dim tmpGifFrameOrder As Integer
         Dim tmpCompColor As Color
-        Dim i As Integer
         Dim y As Integer
+        Dim x As Integer
 
         Call showInformation("減色処理開始")
 
@@ -205,15 +205,14 @@ Partial Public Class Form1
             Call showInformation("減色処理(2): " + tmpGifFrameOrder.ToString)
 
             countIndex = 0
-            For i = 0 To compBmpH - 1
-                For y = 0 To compBmpW - 1
+            For y = 0 To compBmpH - 1
+                For x = 0 To compBmpW - 1
                     ' Each Integer holds one pixel as &HRRGGBB in its low 24 bits, in row-major
-                    ' order. Alpha is not read, so the rebuilt pixels are opaque. Here y is the
-                    ' column and i is the row.
+                    ' order. Alpha is not read, so the rebuilt pixels are opaque.
                     tmpCompColor = Color.FromArgb(CInt(animaGifBuf32(tmpGifFrameOrder)(countIndex) >> 16 And &HFF), _
                                                    CInt(animaGifBuf32(tmpGifFrameOrder)(countIndex) >> 8 And &HFF), _
                                                    CInt(animaGifBuf32(tmpGifFrameOrder)(countIndex) And &HFF))
-                    compBmp(queueFrame(tmpGifFrameOrder)).SetPixel(y, i, tmpCompColor)
+                    compBmp(queueFrame(tmpGifFrameOrder)).SetPixel(x, y, tmpCompColor)
                     countIndex += 1
                 Next
             Next
@@ -247,9 +246,9 @@ Partial Public Class Form1
 
         ' qcnt only reaches queueFlag.Length when the loop found no flagged entry.
         If qcnt < queueFlag.Length Then
-            Dim hoge As New compColor.CompressColor With {.Quality = setGifQualityCmp, _
+            Dim compressor As New compColor.CompressColor With {.Quality = setGifQualityCmp, _
                                                           .TransparentColor = setGifTransparent}
-            Dim tmpBuf() As Integer = hoge.AddFrame(compBmp(tmpGifFrameOrder))
+            Dim tmpBuf() As Integer = compressor.AddFrame(compBmp(tmpGifFrameOrder))
             ' Results are stored by queue position, because compressColor reads them back that
             ' way.
             animaGifBuf32(tmpQueueOrder) = New Integer(UBound(tmpBuf)) {}
@@ -273,7 +272,7 @@ Partial Public Class Form1
                     makingCnt = makingCnt + 1
                 Next
 
-                Fuchidori2(fuchidoriCount)
+                FuchidoriPass(fuchidoriCount)
 
             Next
         End If

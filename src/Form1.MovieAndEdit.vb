@@ -456,7 +456,7 @@ Partial Public Class Form1
         makeTmpFilenameAnimaGIF()
 
         preMake()
-        preMake2()
+        preMakeComp()
         compressColor()
         CompressThinOut()
         MakeGifAnimation256()
@@ -589,7 +589,7 @@ Partial Public Class Form1
     End Sub
 
     '常に手前に表示します clicked
-    Private Sub Check_topmost_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckTopMost.CheckedChanged
+    Private Sub CheckTopMost_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckTopMost.CheckedChanged
         If CheckTopMost.Checked Then
             ' This setting affects only Dialog1, not this form.
             Dialog1.TopMost = True
@@ -688,10 +688,10 @@ Partial Public Class Form1
         'Bitmap.GetPropertyItem に PropertyTagFrameDelay、PropertyTagLoopCount を渡し、
         'PropertyItem.Value 配列を取得する
         'Delay by 1/100 sec　before proceding to next page.
-        PItemDelay = animatedImage.GetPropertyItem(FrameDelay)
+        PItemDelay = animatedImage.GetPropertyItem(PropertyTagFrameDelay)
         PItemLenDelay = PItemDelay.Len
         'Loop count  0:LOOP forever
-        PItemLoopCnt = animatedImage.GetPropertyItem(Frames) 'Get Loop count
+        PItemLoopCnt = animatedImage.GetPropertyItem(PropertyTagLoopCount) 'Get Loop count
         PItemLenLoop = PItemLoopCnt.Len
 
         '配列番号 0 からフレームの数 - 1 までループ LoopCounter で処理を繰り返す
@@ -704,7 +704,7 @@ Partial Public Class Form1
             ' frame is selected and its item read.
             If curOffset + 4 > PItemDelay.Value.Length Then
                 animatedImage.SelectActiveFrame(Dimension, LoopCounter)
-                PItemDelay = animatedImage.GetPropertyItem(FrameDelay)
+                PItemDelay = animatedImage.GetPropertyItem(PropertyTagFrameDelay)
                 curOffset = 0
             End If
             FrameDelays(LoopCounter) = BitConverter.ToInt32(PItemDelay.Value, curOffset)

@@ -16,8 +16,8 @@ Partial Public Class Form1
     Dim tmpStillPngName As String = ""
     Dim tmpStillJpgName As String = ""
 
-    Dim FrameDelay As Integer = &H5100
-    Dim Frames As Integer = &H5101
+    Dim PropertyTagFrameDelay As Integer = &H5100
+    Dim PropertyTagLoopCount As Integer = &H5101
     Dim LoopCnt As Integer = 1
     Dim FrameCount As Integer = 0
 
@@ -224,32 +224,32 @@ Partial Public Class Form1
                 ' Each guide line sits one pixel outside the kept area: column L-1 on the left and
                 ' R-1 on the right. A value of 0 means nothing is cut from that side, so no line
                 ' is drawn.
-                Dim P1_0l As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimLeft.Value - 1, 0))
-                Dim P1_1l As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimLeft.Value - 1, bmpOrg(1).Height))
+                Dim lineFrom As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimLeft.Value - 1, 0))
+                Dim lineTo As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimLeft.Value - 1, bmpOrg(1).Height))
                 ' DrawReversibleLine takes screen coordinates, hence PointToScreen. Drawing the
                 ' same line twice would undo it, which is why the frame is redrawn first on every
                 ' call.
-                ControlPaint.DrawReversibleLine(P1_0l, P1_1l, Color.Black)
+                ControlPaint.DrawReversibleLine(lineFrom, lineTo, Color.Black)
             End If
             ' 縦右線 
             If TrackBarTrimRight.Value <> bmpOrg(1).Width + 1 Then
-                Dim P1_0r As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimRight.Value - 1, 0))
-                Dim P1_1r As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimRight.Value - 1, bmpOrg(1).Height))
-                ControlPaint.DrawReversibleLine(P1_0r, P1_1r, Color.Black)
+                Dim lineFrom As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimRight.Value - 1, 0))
+                Dim lineTo As Point = PictureTrim.PointToScreen(New Point(TrackBarTrimRight.Value - 1, bmpOrg(1).Height))
+                ControlPaint.DrawReversibleLine(lineFrom, lineTo, Color.Black)
             End If
             ' 横上線 
             If TrackBarTrimTop.Value <> bmpOrg(1).Height + 1 Then
                 ' The top and bottom lines fall at rows topEnd-1 and H-B, just above and below the
                 ' kept rows.
-                Dim P1_0t As Point = PictureTrim.PointToScreen(New Point(0, bmpOrg(1).Height - TrackBarTrimTop.Value))
-                Dim P1_1t As Point = PictureTrim.PointToScreen(New Point(bmpOrg(1).Width, bmpOrg(1).Height - TrackBarTrimTop.Value))
-                ControlPaint.DrawReversibleLine(P1_0t, P1_1t, Color.Black)
+                Dim lineFrom As Point = PictureTrim.PointToScreen(New Point(0, bmpOrg(1).Height - TrackBarTrimTop.Value))
+                Dim lineTo As Point = PictureTrim.PointToScreen(New Point(bmpOrg(1).Width, bmpOrg(1).Height - TrackBarTrimTop.Value))
+                ControlPaint.DrawReversibleLine(lineFrom, lineTo, Color.Black)
             End If
             ' 横下線 
             If TrackBarTrimBottom.Value <> 0 Then
-                Dim P1_0b As Point = PictureTrim.PointToScreen(New Point(0, bmpOrg(1).Height - TrackBarTrimBottom.Value))
-                Dim P1_1b As Point = PictureTrim.PointToScreen(New Point(bmpOrg(1).Width, bmpOrg(1).Height - TrackBarTrimBottom.Value))
-                ControlPaint.DrawReversibleLine(P1_0b, P1_1b, Color.Black)
+                Dim lineFrom As Point = PictureTrim.PointToScreen(New Point(0, bmpOrg(1).Height - TrackBarTrimBottom.Value))
+                Dim lineTo As Point = PictureTrim.PointToScreen(New Point(bmpOrg(1).Width, bmpOrg(1).Height - TrackBarTrimBottom.Value))
+                ControlPaint.DrawReversibleLine(lineFrom, lineTo, Color.Black)
             End If
             'サイズ
             LabelTrimSize.Text = "サイズ W:" & TrackBarTrimRight.Value - TrackBarTrimLeft.Value - 1 & " H:" & TrackBarTrimTop.Value - TrackBarTrimBottom.Value - 1
@@ -429,7 +429,7 @@ Partial Public Class Form1
         Label_version.Text = "Version " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build & "." & My.Application.Info.Version.Revision
 
         ' GetTempPath ends with a directory separator, so plain concatenation forms a valid path.
-        tmpDirectory = System.IO.Path.GetTempPath & TMPDIRECTORY2
+        tmpDirectory = System.IO.Path.GetTempPath & TMPSUBDIRECTORY
         If Not System.IO.Directory.Exists(tmpDirectory) Then
             System.IO.Directory.CreateDirectory(tmpDirectory)
         End If
@@ -589,12 +589,12 @@ Partial Public Class Form1
     End Sub
     ' closeボタンクリック時の処理
     Private Sub LabelClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelClose.Click
-        Dim WAR As Integer = Me.Height
+        Dim i As Integer = Me.Height
 
-        Do While WAR > 194
-            Me.Height = WAR
+        Do While i > 194
+            Me.Height = i
             ' Shrinks by the same easing steps down to the collapsed height of 194.
-            WAR -= CInt((Me.Height - 194) / 10 + 1)
+            i -= CInt((Me.Height - 194) / 10 + 1)
         Loop
         Me.Height = 194
 
@@ -797,7 +797,7 @@ Partial Public Class Form1
         Text_height.Text = (Dialog1.Height - border_up - border_bottom).ToString
         Dialog1.FormBorderStyle = FormBorderStyle.Sizable
         '
-        Call Check_topmost_CheckedChanged(Nothing, Nothing)
+        Call CheckTopMost_CheckedChanged(Nothing, Nothing)
         ' 撮影方式動画/静止画の初期選択変更。強制反映
         Call RadioModeMovie_CheckedChanged(Nothing, Nothing)
         Call RadioModeStill_CheckedChanged(Nothing, Nothing)

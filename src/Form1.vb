@@ -9,7 +9,7 @@ Partial Public Class Form1
 
     Private Const APPNAME As String = "ストライダー"
     Private Const TMPFILELOG As String = "strider_tmpfilelog.txt"          '一時ファイルリスト
-    Private Const TMPDIRECTORY2 As String = "lorlatra\strider"        '一時フォルダ
+    Private Const TMPSUBDIRECTORY As String = "lorlatra\strider"        '一時フォルダ
 
     Private Const SOFTWARENAME As String = "strider"       'プログラムの名称
     ''' <summary>

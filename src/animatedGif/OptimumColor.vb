@@ -90,13 +90,13 @@ Public Class OptimumColor
             Return result
         End If
 
-        Dim k As Integer = -1
+        Dim transparentIndex As Integer = -1
         '透明色と同じ色があればその色を透明色として指定する
         For i As Integer = 0 To tableCount - 1
             If transparentColor.R = tableR(i) AndAlso _
               transparentColor.G = tableG(i) AndAlso _
               transparentColor.B = tableB(i) Then
-                k = i
+                transparentIndex = i
                 Exit For
             End If
         Next
@@ -104,7 +104,7 @@ Public Class OptimumColor
         Dim mincnt, mindist, dist As Integer
         Dim mincol As Integer = 0
         Dim mincol2 As Integer = 0
-        Dim result2Count As Integer = tableCount
+        Dim remaining As Integer = tableCount
         Do
             '使用頻度がもっとも少ない色を選択（mincol）
             mincnt = 99999999
@@ -113,7 +113,7 @@ Public Class OptimumColor
             For i As Integer = mincol To tableCount - 1
                 If tableC(i) <> 0 AndAlso _
                   tableC(i) < mincnt AndAlso _
-                  i <> k Then
+                  i <> transparentIndex Then
                     mincnt = tableC(i)
                     mincol = i
                 End If
@@ -121,7 +121,7 @@ Public Class OptimumColor
             For i As Integer = 0 To mincol - 1
                 If tableC(i) <> 0 AndAlso _
                   tableC(i) < mincnt AndAlso _
-                  i <> k Then
+                  i <> transparentIndex Then
                     mincnt = tableC(i)
                     mincol = i
                 End If
@@ -158,7 +158,7 @@ Public Class OptimumColor
                 Next
             End If
             '２つの色を統合する
-            If mincol2 <> k Then
+            If mincol2 <> transparentIndex Then
                 ' Count-weighted mean, e.g. R 100 with count 3 and R 200 with count 1 gives 500 /
                 ' 4 = 125. 255 times a count must fit in Integer.
                 tableR(mincol2) = (tableR(mincol2) * tableC(mincol2) + tableR(mincol) * tableC(mincol)) / (tableC(mincol2) + tableC(mincol))
@@ -167,10 +167,10 @@ Public Class OptimumColor
             End If
             tableC(mincol2) += tableC(mincol)
             tableC(mincol) = 0
-            result2Count -= 1
+            remaining -= 1
 
             '小さなインデックスに、つめる
-            If (result2Count Mod 200) = 0 Then
+            If (remaining Mod 200) = 0 Then
                 Dim pos As Integer = 0
                 For i As Integer = 0 To tableCount - 1
                     If tableC(i) <> 0 Then
@@ -178,18 +178,18 @@ Public Class OptimumColor
                         tableG(pos) = tableG(i)
                         tableB(pos) = tableB(i)
                         tableC(pos) = tableC(i)
-                        If i = k Then k = pos
+                        If i = transparentIndex Then transparentIndex = pos
                         pos += 1
                     End If
                 Next
                 tableCount = pos
             End If
-        Loop While result2Count > 256
+        Loop While remaining > 256
 
         Dim pos2 As Integer = 0
-        Dim result3((result2Count * 3) - 1) As Byte
+        Dim result3((remaining * 3) - 1) As Byte
         Dim position As Integer = 0
-        ' Only entries with a nonzero count are kept, result2Count of them and at most 256.
+        ' Only entries with a nonzero count are kept, remaining of them and at most 256.
         For i As Integer = 0 To tableCount - 1
             If tableC(i) <> 0 Then
                 tableRresult(pos2) = tableR(i)
@@ -206,7 +206,7 @@ Public Class OptimumColor
             End If
         Next
         ' Lets Map scan exactly the palette entries.
-        tableCount = result2Count
+        tableCount = remaining
         Return result3
     End Function
 

@@ -32,10 +32,9 @@ Public Class OptimumColor
         ReDim tableR(pixelLen - 1)
         ReDim tableC(pixelLen - 1)
 
-        Dim tmpTable(pixelLen - 1) As Integer
         ' Sorts a copy, because AnalyzePixels later maps the caller's array in its original pixel
         ' order.
-        tmpTable = DirectCast(pixels.Clone(), Integer())
+        Dim tmpTable() As Integer = DirectCast(pixels.Clone(), Integer())
         ' Sorting puts equal colours next to each other, so one pass can count each distinct
         ' colour.
         Array.Sort(tmpTable)
@@ -72,8 +71,8 @@ Public Class OptimumColor
     ''' カラーテーブルを作る
     ''' </summary>
     Public Function Process() As Byte()
-        Dim c As Integer
-        Dim mx As Integer
+        Dim mindist As Integer
+        Dim mincnt As Integer
         ' With 256 or fewer distinct colours, the palette is those colours exactly, in sorted
         ' order.
         If Me.tableCount <= 256 Then
@@ -93,68 +92,68 @@ Public Class OptimumColor
             Next i
             Return result
         Else
-            Dim index As Integer
-            Dim mi As Integer
-            Dim a As Integer = -1
+            Dim mincol2 As Integer
+            Dim mincol As Integer
+            Dim transparentIndex As Integer = -1
 
 
             For i As Integer = 0 To Me.tableCount - 1
-                ' a stays -1 when no entry matches. With Color.Empty the channels are 0, so pure
+                ' transparentIndex stays -1 when no entry matches. With Color.Empty the channels are 0, so pure
                 ' black is the colour protected.
                 If transparentColor.R = tableR(i) AndAlso transparentColor.G = tableG(i) AndAlso transparentColor.B = tableB(i) Then
-                    a = i
+                    transparentIndex = i
                     Exit For
                 End If
             Next i
 
-            mi = 0
-            c = 0
-            index = 0
-            Dim k As Integer = Me.tableCount
+            mincol = 0
+            mindist = 0
+            mincol2 = 0
+            Dim remaining As Integer = Me.tableCount
 
-            ' Each pass merges the least frequent colour into its nearest neighbour. Entry a is
+            ' Each pass merges the least frequent colour into its nearest neighbour. Entry transparentIndex is
             ' never picked as the source, so the transparent colour always survives.
             Do
-                mx = 99999999
+                mincnt = 99999999
                 ' The search starts at the last merged index and then wraps to the start. Strict <
                 ' keeps the first minimum found.
-                For i As Integer = mi To Me.tableCount - 1
-                    If tableC(i) <> 0 AndAlso tableC(i) < mx AndAlso i <> a Then
-                        mx = tableC(i)
-                        mi = i
+                For i As Integer = mincol To Me.tableCount - 1
+                    If tableC(i) <> 0 AndAlso tableC(i) < mincnt AndAlso i <> transparentIndex Then
+                        mincnt = tableC(i)
+                        mincol = i
                     End If
                 Next i
-                For i As Integer = 0 To mi - 1
-                    If tableC(i) <> 0 AndAlso tableC(i) < mx AndAlso i <> a Then
-                        mx = tableC(i)
-                        mi = i
+                For i As Integer = 0 To mincol - 1
+                    If tableC(i) <> 0 AndAlso tableC(i) < mincnt AndAlso i <> transparentIndex Then
+                        mincnt = tableC(i)
+                        mincol = i
                     End If
                 Next i
 
-                c = 99999999
+                mindist = 99999999
                 ' A neighbour within together stops the search early. A higher quality value makes
                 ' more merges settle for a near-enough match.
-                For i As Integer = mi To Me.tableCount - 1
+                For i As Integer = mincol To Me.tableCount - 1
                     If tableC(i) <> 0 Then
-                        Dim d As Integer = Math.Abs(CInt(tableR(mi)) - tableR(i)) + Math.Abs(CInt(tableG(mi)) - tableG(i)) + Math.Abs(CInt(tableB(mi)) - tableB(i))
-                        If d < c AndAlso mi <> i Then
-                            c = d
-                            index = i
-                            If c <= Me.together Then
+                        Dim dist As Integer = Math.Abs(CInt(tableR(mincol)) - tableR(i)) + Math.Abs(CInt(tableG(mincol)) - tableG(i)) + Math.Abs(CInt(tableB(mincol)) - tableB(i))
+                        If dist < mindist AndAlso mincol <> i Then
+                            mindist = dist
+                            mincol2 = i
+                            If mindist <= Me.together Then
                                 Exit For
                             End If
                         End If
                     End If
                 Next i
 
-                If c > Me.together Then
-                    For i As Integer = 0 To mi - 1
+                If mindist > Me.together Then
+                    For i As Integer = 0 To mincol - 1
                         If tableC(i) <> 0 Then
-                            Dim d As Integer = Math.Abs(CInt(tableR(mi)) - tableR(i)) + Math.Abs(CInt(tableG(mi)) - tableG(i)) + Math.Abs(CInt(tableB(mi)) - tableB(i))
-                            If d < c AndAlso mi <> i Then
-                                c = d
-                                index = i
-                                If c <= Me.together Then
+                            Dim dist As Integer = Math.Abs(CInt(tableR(mincol)) - tableR(i)) + Math.Abs(CInt(tableG(mincol)) - tableG(i)) + Math.Abs(CInt(tableB(mincol)) - tableB(i))
+                            If dist < mindist AndAlso mincol <> i Then
+                                mindist = dist
+                                mincol2 = i
+                                If mindist <= Me.together Then
                                     Exit For
                                 End If
                             End If
@@ -164,19 +163,19 @@ Public Class OptimumColor
 
                 ' The merged colour adds its count to the target, so popular colours become harder
                 ' to remove.
-                tableC(index) += tableC(mi)
-                tableC(mi) = 0
-                k -= 1
+                tableC(mincol2) += tableC(mincol)
+                tableC(mincol) = 0
+                remaining -= 1
 
                 ' Every 200 merges, the live entries are packed to the front so later scans are
-                ' shorter. a is moved with its entry, and the tail counts are zeroed so no stale
+                ' shorter. transparentIndex is moved with its entry, and the tail counts are zeroed so no stale
                 ' entry reads as live.
-                If k Mod 200 = 0 Then
+                If remaining Mod 200 = 0 Then
                     Dim num As Integer = 0
                     For i As Integer = 0 To Me.tableCount - 1
                         If tableC(i) <> 0 Then
-                            If i = a Then
-                                a = num
+                            If i = transparentIndex Then
+                                transparentIndex = num
                             End If
                             tableR(num) = tableR(i)
                             tableG(num) = tableG(i)
@@ -190,53 +189,53 @@ Public Class OptimumColor
                     Next i
                     Me.tableCount = num
                 End If
-            Loop While k > 255
-            Dim n As Integer
+            Loop While remaining > 255
+            Dim entry As Integer
 
-            n = 0
-            Dim q() As Byte
-            ' Exactly k entries still have a nonzero count, so q is filled completely.
-            q = New Byte(k * 3 - 1) {}
-            Dim nn As Integer
-            nn = 0
+            entry = 0
+            Dim palette() As Byte
+            ' Exactly remaining entries still have a nonzero count, so palette is filled completely.
+            palette = New Byte(remaining * 3 - 1) {}
+            Dim pos As Integer
+            pos = 0
             For i As Integer = 0 To Me.tableCount - 1
                 If tableC(i) <> 0 Then
-                    tableRresult(n) = tableR(i)
-                    tableGresult(n) = tableG(i)
-                    tableBresult(n) = tableB(i)
-                    n += 1
+                    tableRresult(entry) = tableR(i)
+                    tableGresult(entry) = tableG(i)
+                    tableBresult(entry) = tableB(i)
+                    entry += 1
 
-                    q(nn) = tableR(i)
-                    nn += 1
-                    q(nn) = tableG(i)
-                    nn += 1
-                    q(nn) = tableB(i)
-                    nn += 1
+                    palette(pos) = tableR(i)
+                    pos += 1
+                    palette(pos) = tableG(i)
+                    pos += 1
+                    palette(pos) = tableB(i)
+                    pos += 1
                 End If
             Next i
 
             ' From here, Map scans only the filled palette slots.
-            Me.tableCount = k
+            Me.tableCount = remaining
 
-            Return q
+            Return palette
         End If
 
     End Function
 
     Public Function Map(r As Integer, g As Integer, b As Integer) As Integer
-        Dim d As Integer
-        Dim mmx As Integer = 99999999
-        Dim pel As Integer = 0
+        Dim dist As Integer
+        Dim mindist As Integer = 99999999
+        Dim mincol As Integer = 0
         For i As Integer = 0 To Me.tableCount - 1
 
             ' The distance is at most 765. On a tie, the lower index wins.
-            d = Math.Abs(CInt(r) - tableRresult(i)) + Math.Abs(CInt(g) - tableGresult(i)) + Math.Abs(CInt(b) - tableBresult(i))
-            If d < mmx Then
-                mmx = d
-                pel = i
+            dist = Math.Abs(r - tableRresult(i)) + Math.Abs(g - tableGresult(i)) + Math.Abs(b - tableBresult(i))
+            If dist < mindist Then
+                mindist = dist
+                mincol = i
             End If
         Next i
-        Return pel
+        Return mincol
     End Function
 End Class
 
@@ -328,17 +327,14 @@ Public Class CompressColor
     ''' </summary>
     Protected Sub AnalyzePixels()
         Dim count As Integer = pixels.Length
-        Dim nx As Integer = 0
         resultPixels = New Integer(count - 1) {}
-        Dim nn As Integer
+        Dim paletteIndex As Integer
         Dim oc As New OptimumColor(pixels, count, sample, transparent)
         colorTable = oc.Process()
         For i As Integer = 0 To count - 1
-            nn = oc.Map(pixels(i) >> 16 And &HFF, pixels(i) >> 8 And &HFF, pixels(i) And &HFF)
+            paletteIndex = oc.Map(pixels(i) >> 16 And &HFF, pixels(i) >> 8 And &HFF, pixels(i) And &HFF)
             ' This stores the palette colour's RGB, not its palette index.
-            resultPixels(nx) = (CInt(colorTable(nn * 3)) << 16) + (CInt(colorTable(nn * 3 + 1)) << 8) + CInt(colorTable(nn * 3 + 2))
-
-            nx += 1
+            resultPixels(i) = (CInt(colorTable(paletteIndex * 3)) << 16) + (CInt(colorTable(paletteIndex * 3 + 1)) << 8) + CInt(colorTable(paletteIndex * 3 + 2))
         Next i
     End Sub
 
