@@ -291,7 +291,7 @@ Partial Public Class Form1
         ' Timer.Interval rejects values below 1. This happens when the fps rounds the interval to
         ' 0, that is, above 2000 fps.
         If frameInterval < 1 Then
-            frameInterval = IMAGESHEETS
+            frameInterval = 1000
             TextEditFPS.Text = "1"
         End If
         TimerPreview.Interval = frameInterval
@@ -584,7 +584,7 @@ Partial Public Class Form1
 
     'タイトルバーの表示
     Private Sub showTitle(ByVal str As String)
-        Me.Text = str & " ストライダー"
+        Me.Text = str & " " & APPNAME
         Application.DoEvents()
     End Sub
 
@@ -634,7 +634,7 @@ Partial Public Class Form1
 
     '一時ファイルを記録する
     Private Sub makeTmpFilelog(ByVal tmpfilePath As String)
-        Dim sw As New StreamWriter(tmpDirectory & "\strider_tmpfilelog.txt" _
+        Dim sw As New StreamWriter(tmpDirectory & "\" & TMPFILELOG _
                 , True)    'アペンド
         sw.WriteLine(tmpfilePath)
         sw.Close()
@@ -642,15 +642,15 @@ Partial Public Class Form1
 
     '一時ファイルを記録をもとに削除する
     Private Sub unlinkTmpFilelog()
-        If File.Exists(tmpDirectory & "\strider_tmpfilelog.txt") Then
-            Using sr As New StreamReader(tmpDirectory & "\strider_tmpfilelog.txt")
+        If File.Exists(tmpDirectory & "\" & TMPFILELOG) Then
+            Using sr As New StreamReader(tmpDirectory & "\" & TMPFILELOG)
                 ' Listed files that no longer exist are skipped. The log itself is deleted last.
                 While sr.Peek() >= 0
                     Dim tmpfile As String = sr.ReadLine()
                     If File.Exists(tmpfile) Then File.Delete(tmpfile)
                 End While
             End Using
-            If File.Exists(tmpDirectory & "\strider_tmpfilelog.txt") Then File.Delete(tmpDirectory & "\strider_tmpfilelog.txt")
+            If File.Exists(tmpDirectory & "\" & TMPFILELOG) Then File.Delete(tmpDirectory & "\" & TMPFILELOG)
         End If
     End Sub
 

@@ -8,8 +8,8 @@ Partial Public Class Form1
     ''' <summary>
     ''' Slots are used from index 1. Slot 0 is not filled by the capture loop.
     ''' </summary>
-    Dim bmpOrg(1000) As Bitmap 'トリミング前データ
-    Dim bmpTrim(1000) As Bitmap 'トリミング後データ
+    Dim bmpOrg(IMAGESHEETS) As Bitmap 'トリミング前データ
+    Dim bmpTrim(IMAGESHEETS) As Bitmap 'トリミング後データ
 
     Dim tmpAnimaGifName As String = ""
     Dim tmpStillGifName As String = ""
@@ -21,10 +21,10 @@ Partial Public Class Form1
     Dim LoopCnt As Integer = 1
     Dim FrameCount As Integer = 0
 
-    Dim compBmp(1000) As Bitmap
-    Dim animaGifBuf(1000)() As Byte
-    Dim animaGifBuf32(1000)() As Int32
-    Dim animaGifBufOk(1000) As Boolean
+    Dim compBmp(IMAGESHEETS) As Bitmap
+    Dim animaGifBuf(IMAGESHEETS)() As Byte
+    Dim animaGifBuf32(IMAGESHEETS)() As Int32
+    Dim animaGifBufOk(IMAGESHEETS) As Boolean
 
     Dim optimizeTransparent As Boolean
 
@@ -424,7 +424,7 @@ Partial Public Class Form1
 
         TimerCapture.Enabled = False
         TimerWait.Enabled = False
-        TimerWait.Interval = IMAGESHEETS
+        TimerWait.Interval = 1000
 
         Label_version.Text = "Version " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build & "." & My.Application.Info.Version.Revision
 
@@ -494,7 +494,7 @@ Partial Public Class Form1
 
         toolTip1 = New ToolTip(Me.components)
         toolTip1.InitialDelay = 2000
-        toolTip1.ReshowDelay = IMAGESHEETS
+        toolTip1.ReshowDelay = 1000
         toolTip1.AutoPopDelay = 10000
         toolTip1.ShowAlways = True
         toolTip1.SetToolTip(ButtonWindow, "撮影窓を表示します。または撮影窓の位置と幅を設定します")
