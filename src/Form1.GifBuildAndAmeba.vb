@@ -158,7 +158,7 @@ Partial Public Class Form1
             Dim rectTmp As New Rectangle(0, 0, rectComp.Width, rectComp.Height)
             For frame = fStart To fEnd Step stepNum
                 Call showInformation("自動透過トリミング処理中(2): " & frame.ToString)
-                Dim tBmp As New Bitmap(trimRight - trimLeft + 1, trimBottom - trimTop + 1)
+                Dim tBmp As New Bitmap(rectComp.Width, rectComp.Height)
                 Dim tGra As Graphics = Graphics.FromImage(tBmp)
                 tGra.DrawImage(compBmp(frame), rectTmp, rectComp, GraphicsUnit.Pixel)
                 tGra.Dispose()
@@ -166,16 +166,14 @@ Partial Public Class Form1
                 compBmp(frame) = tBmp.Clone
                 tBmp.Dispose()
             Next
-            setGifImagesize = New Size(trimRight - trimLeft + 1, trimBottom - trimTop + 1)
+            setGifImagesize = rectComp.Size
         End If
     End Sub
     Private Sub MakeGifAnimation()
-        Dim frameFrom As Integer = fStart
-        Dim frameTo As Integer = fEnd
         Dim i As Integer
         'キューフラグを設定
         Dim t1 As Integer = 0
-        For i = frameFrom To frameTo Step stepNum
+        For i = fStart To fEnd Step stepNum
             queueFlag(t1) = True
             t1 += 1
         Next
@@ -236,9 +234,7 @@ Partial Public Class Form1
             Else
                 gif.Start(False)
             End If
-            Dim data() As Byte = gif.AddFrame(compBmp(tFrame))
-            ReDim animaGifBuf(tQueue)(data.Length - 1)
-            animaGifBuf(tQueue) = data.Clone
+            animaGifBuf(tQueue) = gif.AddFrame(compBmp(tFrame))
             gif.Finish()
             animaGifBufOk(tQueue) = True
         End If
@@ -263,13 +259,11 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MakeGifAnimation256()
-        Dim frameFrom As Integer = fStart
-        Dim frameTo As Integer = fEnd
         Dim i As Integer
 
         'キューフラグを設定
         Dim t1 As Integer = 0
-        For i = frameFrom To frameTo Step stepNum
+        For i = fStart To fEnd Step stepNum
             queueFlag(t1) = True
             t1 += 1
         Next
@@ -336,9 +330,7 @@ Partial Public Class Form1
             Else
                 gif.Start(False)
             End If
-            Dim data() As Byte = gif.AddFrame(compBmp(tFrame))
-            ReDim animaGifBuf(tQueue)(data.Length - 1)
-            animaGifBuf(tQueue) = data.Clone
+            animaGifBuf(tQueue) = gif.AddFrame(compBmp(tFrame))
             gif.Finish()
             animaGifBufOk(tQueue) = True
         End If
@@ -511,13 +503,8 @@ Partial Public Class Form1
             Return respStr
 
         Catch ex As Net.WebException
-            If ex.Status = Net.WebExceptionStatus.ProtocolError Then
-                MessageBox.Show(Me, "アメーバにアクセス出来ませんでした" & vbNewLine & vbNewLine & _
-                                ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Else
-                MessageBox.Show(Me, "アメーバにアクセス出来ませんでした" & vbNewLine & vbNewLine & _
-                                ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            End If
+            MessageBox.Show(Me, "アメーバにアクセス出来ませんでした" & vbNewLine & vbNewLine & _
+                            ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return ""
     End Function
@@ -561,13 +548,8 @@ Partial Public Class Form1
             Return respStr
 
         Catch ex As System.Net.WebException
-            If ex.Status = System.Net.WebExceptionStatus.ProtocolError Then
-                MessageBox.Show(Me, "アメーバにログイン出来ませんでした" & vbNewLine & vbNewLine & _
-                                ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            Else
-                MessageBox.Show(Me, "アメーバにログイン出来ませんでした" & vbNewLine & vbNewLine & _
-                               ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            End If
+            MessageBox.Show(Me, "アメーバにログイン出来ませんでした" & vbNewLine & vbNewLine & _
+                            ex.Message, APPNAME, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return ""
     End Function

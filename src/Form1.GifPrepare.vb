@@ -16,11 +16,8 @@ Partial Public Class Form1
         Call showInformation("前処理開始")
 
         '選択されたフレーム数、領域を格納する。
-        Dim selectFrameStartOrg As Integer = integerVal(TextEditStart.Text)
-        Dim selectFrameEndOrg As Integer = integerVal(TextEditEnd.Text)
-
-        fStart = selectFrameStartOrg
-        fEnd = selectFrameEndOrg
+        fStart = integerVal(TextEditStart.Text)
+        fEnd = integerVal(TextEditEnd.Text)
         If fStart > imageCountMax Then fStart = imageCountMax
         If fEnd > imageCountMax Then fEnd = imageCountMax
 
@@ -209,9 +206,9 @@ Partial Public Class Form1
                 For x = 0 To compBmpW - 1
                     ' Each Integer holds one pixel as &HRRGGBB in its low 24 bits, in row-major
                     ' order. Alpha is not read, so the rebuilt pixels are opaque.
-                    tmpCompColor = Color.FromArgb(CInt(animaGifBuf32(tmpGifFrameOrder)(countIndex) >> 16 And &HFF), _
-                                                   CInt(animaGifBuf32(tmpGifFrameOrder)(countIndex) >> 8 And &HFF), _
-                                                   CInt(animaGifBuf32(tmpGifFrameOrder)(countIndex) And &HFF))
+                    tmpCompColor = Color.FromArgb(animaGifBuf32(tmpGifFrameOrder)(countIndex) >> 16 And &HFF, _
+                                                   animaGifBuf32(tmpGifFrameOrder)(countIndex) >> 8 And &HFF, _
+                                                   animaGifBuf32(tmpGifFrameOrder)(countIndex) And &HFF)
                     compBmp(queueFrame(tmpGifFrameOrder)).SetPixel(x, y, tmpCompColor)
                     countIndex += 1
                 Next
@@ -248,11 +245,9 @@ Partial Public Class Form1
         If qcnt < queueFlag.Length Then
             Dim compressor As New compColor.CompressColor With {.Quality = setGifQualityCmp, _
                                                           .TransparentColor = setGifTransparent}
-            Dim tmpBuf() As Integer = compressor.AddFrame(compBmp(tmpGifFrameOrder))
             ' Results are stored by queue position, because compressColor reads them back that
             ' way.
-            animaGifBuf32(tmpQueueOrder) = New Integer(UBound(tmpBuf)) {}
-            animaGifBuf32(tmpQueueOrder) = CType(tmpBuf.Clone, Integer())
+            animaGifBuf32(tmpQueueOrder) = compressor.AddFrame(compBmp(tmpGifFrameOrder))
             animaGifBufOk(tmpQueueOrder) = True                             'フレーム完成した
         End If
     End Sub

@@ -197,7 +197,6 @@ Partial Public Class Form1
                 ' edits work on bmpTrim and leave bmpOrg intact.
                 bmpTrim(i) = Nothing
                 If Not bmpOrg(i) Is Nothing Then
-                    bmpTrim(i) = New Bitmap(bmpOrg(i).Width, bmpOrg(i).Height)
                     bmpTrim(i) = CType(bmpOrg(i).Clone, Bitmap)
                 End If
             Next

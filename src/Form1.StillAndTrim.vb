@@ -26,10 +26,6 @@ Partial Public Class Form1
     Dim animaGifBuf32(IMAGESHEETS)() As Int32
     Dim animaGifBufOk(IMAGESHEETS) As Boolean
 
-    Dim optimizeTransparent As Boolean
-
-    Dim midiStream As Integer
-
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -84,8 +80,6 @@ Partial Public Class Form1
         bmpTrim(imageCount) = Nothing
         ' Until a trim is applied, the trimmed frame is a full copy of the original.
         If bmpOrg(imageCount) Is Nothing = False Then
-            ' 自己参照エラーを回避するため、ひとまず代入を経由する
-            bmpTrim(imageCount) = New Bitmap(bmpOrg(imageCount).Width, bmpOrg(imageCount).Height)
             bmpTrim(imageCount) = CType(bmpOrg(imageCount).Clone, Bitmap)
         End If
 
@@ -401,9 +395,8 @@ Partial Public Class Form1
     End Function
 
     ' 引数msの時間、DoEventsする
-    Private Sub stopwatchDoevent(ByVal num As Integer)
+    Private Sub stopwatchDoevent(ByVal msec As Integer)
         Dim sw As Stopwatch = New Stopwatch()
-        Dim msec As Integer = num
 
         Do
             'タイマ開始
