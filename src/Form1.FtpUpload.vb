@@ -1,10 +1,6 @@
 Partial Public Class Form1
 	Inherits System.Windows.Forms.Form
 
-        '定数宣言(Const 定数名 As 型＝値)
-
-        '変数宣言
-
 #Region "FTPファイルアップロード"
 	Private Sub ButtonFtpUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFtpUpload.Click
 

@@ -3,19 +3,6 @@ Imports System.Threading
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "定数定義"
-#End Region 'Const
-
-
-#Region "変数定義"
-    '前処理用変数
-    '後処理用変数
-    '最適化・ふちどり・静止画・アニメーション処理用変数
-#End Region 'Var
-
-#Region "Win32API"
-#End Region 'Win32API
-
 #Region "フォーム処理"
     Private Sub FuchidoriPass(ByVal cnt As Integer)
         Dim i As Integer

@@ -3,10 +3,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    ' 22.06.04 [Add Start]
-    ' 22.06.04 [Add End]
-
-
     Private Sub preMake()
         Dim makingCnt As Integer
         Dim stp As Integer
@@ -253,7 +249,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub fuchidori()
-        ' 22.06.08 [Add Start] ふちどり処理
+        ' ふちどり処理
         If CheckEditTransparentFlag.Checked AndAlso CheckEditFuchidoriFlag.Checked Then
             Dim fuchidoriCount As Integer
             Dim fuchidoriTotal As Integer
@@ -271,7 +267,6 @@ Partial Public Class Form1
 
             Next
         End If
-        ' 22.06.08 [Add End]
     End Sub
 
 End Class

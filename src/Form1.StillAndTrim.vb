@@ -740,8 +740,6 @@ Partial Public Class Form1
         TrackBarTrim_Scroll(Nothing, Nothing)
     End Sub
 
-    '２．表示ボタン
-
     ' 撮影するウィンドウを生成・表示する
     Private Sub ButtonWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonWindow.Click
         Dim x As Integer

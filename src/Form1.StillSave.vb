@@ -3,10 +3,6 @@ Imports System.Drawing.Imaging
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    '   切り出しサムネイル
-
-    'Windows フォーム デザイナに必要です。
-
 #Region " 静止画を保存 "
 
     '   **************************************************
